@@ -1,0 +1,71 @@
+Imports System.IO
+Imports System.Linq
+Imports System.Reflection
+
+' Test helper: answers the program's modal windows so that a job's own handler runs to its end.
+' Each reply is taken by the next modal window that opens: a DialogResult presses that button of a
+' message box or closes a form with it, a String is typed into a file dialog, an Action(Of Form) fills
+' one of the program's own dialogs. A message box with no reply left is pressed with its first button.
+Public Class Ui
+    Public Shared ReadOnly Messages As New List(Of String)
+    Private Shared ReadOnly Replies As New Queue(Of Object)
+    Private Shared ReadOnly Seen As New HashSet(Of Form)
+    Private Shared WithEvents Ticker As Timer
+    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+
+    Public Shared Sub Answer(ParamArray replyList As Object())
+        If Ticker Is Nothing Then Ticker = New Timer With {.Interval = 50}
+        For Each r In replyList
+            Replies.Enqueue(r)
+        Next
+        Ticker.Start()
+    End Sub
+
+    Public Shared Sub Reset()
+        Messages.Clear()
+        Replies.Clear()
+        Seen.Clear()
+    End Sub
+
+    ' Pumps the message loop until the condition holds or the time runs out.
+    Public Shared Function WaitFor(condition As Func(Of Boolean), Optional seconds As Integer = 10) As Boolean
+        Dim deadline = DateTime.Now.AddSeconds(seconds)
+        Do Until condition()
+            If DateTime.Now > deadline Then Return False
+            Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        Loop
+        Return True
+    End Function
+
+    Private Shared Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
+        For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            If Not f.Modal OrElse Not f.Visible OrElse Seen.Contains(f) Then Continue For
+            Dim kind = f.GetType().Name
+            If kind = "MessageBoxForm" Then
+                Seen.Add(f)
+                Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
+                Dim buttons = CType(f.GetType().GetField("buttons", Hidden).GetValue(f), Button())
+                Dim reply = If(Replies.Count > 0 AndAlso TypeOf Replies.Peek() Is DialogResult, Replies.Dequeue(), Nothing)
+                Dim pick = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (reply Is Nothing OrElse b.DialogResult = CType(reply, DialogResult)))
+                pick.PerformClick()
+            ElseIf Replies.Count > 0 Then
+                Seen.Add(f)
+                Dim reply = Replies.Dequeue()
+                If kind = "DialogForm" Then
+                    Dim owner = f.GetType().GetField("owner", Hidden).GetValue(f)
+                    If TypeOf reply Is DialogResult Then
+                        f.DialogResult = CType(reply, DialogResult)
+                    Else
+                        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), Control).Text = CStr(reply)
+                        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(owner), Button).PerformClick()
+                    End If
+                ElseIf TypeOf reply Is DialogResult Then
+                    f.DialogResult = CType(reply, DialogResult)
+                Else
+                    CType(reply, Action(Of Form))(f)
+                End If
+            End If
+        Next
+    End Sub
+End Class
