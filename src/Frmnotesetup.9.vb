@@ -39,7 +39,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
 
-    Private Sub 保存ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 保存ToolStripMenuItem.Click, btnsave.Click
+    Private Sub 保存ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 保存ToolStripMenuItem.Click, btnsave.Click, 保存ToolStripMenuItem1.Click
         Try
             save()
             haschange = False
@@ -49,7 +49,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
 
-    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 复制ToolStripMenuItem.Click
+    Private Sub 复制ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 复制ToolStripMenuItem.Click, 复制ToolStripMenuItem1.Click
         Try
             If Mycontrol.Length > 0 Then
                 MyCopyText = Mycontrol
@@ -61,7 +61,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
 
-    Private Sub 粘贴ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 粘贴ToolStripMenuItem.Click
+    Private Sub 粘贴ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 粘贴ToolStripMenuItem.Click, 粘贴ToolStripMenuItem1.Click
         Try
             Dim idxctls As Short
             Dim ctltext As String

@@ -358,4 +358,16 @@ Partial Public Class frmintegrate
             MsgBox(ex.Message)
         End Try
     End Sub
+
+    Private Sub C1FlexGrid1_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles C1FlexGrid1.KeyPressEdit
+        Try
+            ' "|" separates the values stored for each column, so it is refused in a cell.
+            If e.KeyChar = "|" Then
+                e.Handled = True
+                MsgBox("数据中不能包括'|'字符,请修改！", MsgBoxStyle.Information)
+            End If
+        Catch ex As Exception
+            MsgBox(ex.Message)
+        End Try
+    End Sub
 End Class

@@ -335,7 +335,7 @@ Partial Public Class frmnotesetup
     ''' Undoes every edit since the last save and rebuilds the design surface from the restored
     ''' rows.
     ''' </summary>
-    Private Sub 撤消ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click, 撤消ToolStripMenuItem.Click
+    Private Sub 撤消ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btncancel.Click, 撤消ToolStripMenuItem.Click, 撤消ToolStripMenuItem1.Click
         Try
 
             ' RejectChanges removes added rows and restores modified and deleted ones, so every

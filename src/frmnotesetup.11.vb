@@ -48,7 +48,7 @@ Partial Public Class frmnotesetup
             MsgBox(caught.Message)
         End Try
     End Sub
-    Private Sub 加锁ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnlock.Click, 加锁ToolStripMenuItem.Click
+    Private Sub 加锁ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnlock.Click, 加锁ToolStripMenuItem.Click, 加锁ToolStripMenuItem1.Click
         Try
 
             Dim p As Short

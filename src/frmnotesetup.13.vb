@@ -12,7 +12,7 @@ Partial Public Class frmnotesetup
     ''' Recalculates the print-side (P) layout fields from the on-screen (M) fields for each control
     ''' named in Mycontrol, after the user confirms.
     ''' </summary>
-    Private Sub 智能打印定位ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub 智能打印定位ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 智能打印定位ToolStripMenuItem1.Click
         Try
             Dim oSourceImage As Image
             Dim aa As Short
@@ -121,7 +121,7 @@ Partial Public Class frmnotesetup
 #End Region
 
 #Region "打印控件"
-    Private Sub Displaystatus_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Displaystatus_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Displaystatus.TextChanged
         Try
             ' The Format menu is enabled only while the status text contains a semicolon.
             If Displaystatus.Text.IndexOf(";") <> -1 Then 格式OToolStripMenuItem.Enabled = True Else 格式OToolStripMenuItem.Enabled = False

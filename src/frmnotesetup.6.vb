@@ -7,7 +7,7 @@ Imports System.Drawing.Text
 Partial Public Class frmnotesetup
     Inherits System.Windows.Forms.Form
 
-    Private Sub 控件属性ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 控件属性ToolStripMenuItem.Click, btnconproprety.Click
+    Private Sub 控件属性ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 控件属性ToolStripMenuItem.Click, btnconproprety.Click, 控件属性ToolStripMenuItem1.Click
         Dim i As Int16
         Dim myissz As String
         Try

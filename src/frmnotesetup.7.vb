@@ -98,7 +98,7 @@ Partial Public Class frmnotesetup
 
 #Region "标签改变"
     '标签
-    Private Sub 标签ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 标签ToolStripMenuItem.Click
+    Private Sub 标签ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 标签ToolStripMenuItem.Click, btnLabel.Click
         ' This only arms add mode. The control itself is created on the next mouse-up, through
         ' newcontrol.
         Try
@@ -110,7 +110,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
     '编辑框
-    Private Sub 编辑框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 编辑框ToolStripMenuItem.Click
+    Private Sub 编辑框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 编辑框ToolStripMenuItem.Click, btnTextbox.Click
         Try
             toolbarsel = "编辑框"
             MDIchild.Cursor = Cursors.Cross
@@ -120,7 +120,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
     '日期
-    Private Sub 日期ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 日期ToolStripMenuItem.Click
+    Private Sub 日期ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 日期ToolStripMenuItem.Click, btnDate.Click
         Try
             toolbarsel = "日期"
             MDIchild.Cursor = Cursors.Cross
@@ -130,7 +130,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
     '下拉框
-    Private Sub 下拉框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 下拉框ToolStripMenuItem.Click
+    Private Sub 下拉框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 下拉框ToolStripMenuItem.Click, btnCombo.Click
         Try
             toolbarsel = "下拉框"
             MDIchild.Cursor = Cursors.Cross
@@ -140,7 +140,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
     '金额明细
-    Private Sub 金额明细ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 金额明细ToolStripMenuItem.Click
+    Private Sub 金额明细ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 金额明细ToolStripMenuItem.Click, btnMoney.Click
         Try
             toolbarsel = "金额明细"
             MDIchild.Cursor = Cursors.Cross
@@ -149,7 +149,7 @@ Partial Public Class frmnotesetup
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub 条形码ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 条形码ToolStripMenuItem.Click
+    Private Sub 条形码ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 条形码ToolStripMenuItem.Click, btnBarcode.Click
         Try
             toolbarsel = "条形码"
             MDIchild.Cursor = Cursors.Cross
@@ -158,7 +158,7 @@ Partial Public Class frmnotesetup
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub 间隔框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 间隔框ToolStripMenuItem.Click
+    Private Sub 间隔框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 间隔框ToolStripMenuItem.Click, btnSpace.Click
         Try
             toolbarsel = "间隔框"
             MDIchild.Cursor = Cursors.Cross
@@ -167,7 +167,7 @@ Partial Public Class frmnotesetup
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub 检查框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 检查框ToolStripMenuItem.Click
+    Private Sub 检查框ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 检查框ToolStripMenuItem.Click, btnCheck.Click
         Try
             toolbarsel = "检查框"
             MDIchild.Cursor = Cursors.Cross
@@ -176,7 +176,7 @@ Partial Public Class frmnotesetup
             MsgBox(ex.Message)
         End Try
     End Sub
-    Private Sub 图片ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 图片ToolStripMenuItem.Click
+    Private Sub 图片ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 图片ToolStripMenuItem.Click, btnImage.Click
         Try
             toolbarsel = "图片"
             MDIchild.Cursor = Cursors.Cross

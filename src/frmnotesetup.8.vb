@@ -95,7 +95,7 @@ Partial Public Class frmnotesetup
         End Try
     End Sub
 
-    Private Sub 两者ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 两者ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 两者ToolStripMenuItem.Click
         Dim temprent As Object
         Dim singlecontrol As String
         Try
@@ -122,7 +122,7 @@ Partial Public Class frmnotesetup
     ''' <summary>
     ''' Spreads the selected controls so the horizontal gaps between them are equal.
     ''' </summary>
-    Private Sub 水平ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 水平ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 水平ToolStripMenuItem.Click
         Dim offset As Double
         Dim k As Double
         Try
@@ -182,7 +182,7 @@ Partial Public Class frmnotesetup
     ''' <summary>
     ''' The same equal spacing as the horizontal command, using Top and Height.
     ''' </summary>
-    Private Sub 垂直ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub 垂直ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 垂直ToolStripMenuItem.Click
         Dim offset As Double
         Dim k As Double
         Try
@@ -266,7 +266,7 @@ Partial Public Class frmnotesetup
     ''' <summary>
     ''' The button and the menu item share one delete path.
     ''' </summary>
-    Private Sub 删除控件ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndelcon.Click, 删除控件ToolStripMenuItem.Click
+    Private Sub 删除控件ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btndelcon.Click, 删除控件ToolStripMenuItem.Click, 删除控件ToolStripMenuItem1.Click
         deletecontrol()
     End Sub
 
