@@ -9,3 +9,25 @@ Namespace Interop.DAO
     Public Class Placeholder
     End Class
 End Namespace
+
+' Imported by frmnote.12.vb, nothing used.
+Namespace AlreRel
+    Public Class Placeholder
+    End Class
+End Namespace
+
+Namespace AlreRel.DotNetDBAccess
+    Public Class Placeholder
+    End Class
+End Namespace
+
+Namespace AlreRel.DotNetCommunication
+    Public Class Placeholder
+    End Class
+End Namespace
+
+' Imported by frmnote.12.vb, nothing used (the barcode control is Mabry.Windows.Forms.Barcode).
+Namespace Mabry.Barcode
+    Public Class Placeholder
+    End Class
+End Namespace
