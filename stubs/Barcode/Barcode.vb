@@ -199,7 +199,7 @@ Namespace Mabry.Windows.Forms.Barcode
             Next
             Dim ext As String = _ext.TrimStart("-"c, " "c)
             If (fmt = BarcodeFormat.UPC_A OrElse fmt = BarcodeFormat.EAN_13 OrElse fmt = BarcodeFormat.UPC_E OrElse fmt = BarcodeFormat.EAN_8) _
-                AndAlso (ext.Length = 2 OrElse ext.Length = 5) AndAlso IsNumeric(ext) AndAlso ext.IndexOfAny(".-+, ".ToCharArray()) < 0 Then
+                AndAlso (ext Like "##" OrElse ext Like "#####") Then
                 For i As Integer = 1 To 9
                     bars.Add(False)
                 Next
