@@ -1,0 +1,6 @@
+''' <summary>
+''' Shows the picture the caller puts in BackgroundImage.
+''' </summary>
+Public Class frmPrintImage
+
+End Class
