@@ -295,14 +295,6 @@ Namespace C1.Win.C1FlexGrid
                 Invalidate()
             End Set
         End Property
-        Default Public Property Item(ByVal row As Integer, ByVal colName As String) As Object
-            Get
-                Return Item(row, Cols(colName).Index)
-            End Get
-            Set(ByVal value As Object)
-                Item(row, Cols(colName).Index) = value
-            End Set
-        End Property
         Public Function GetData(ByVal row As Integer, ByVal col As Integer) As Object
             Return Item(row, col)
         End Function

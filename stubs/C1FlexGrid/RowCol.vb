@@ -295,14 +295,6 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Function Create() As Column
             Return New Column(Grid)
         End Function
-        Default Public Overloads ReadOnly Property Item(ByVal name As String) As Column
-            Get
-                For Each c As Column In List
-                    If String.Equals(c.Name, name, StringComparison.OrdinalIgnoreCase) Then Return c
-                Next
-                Return Nothing
-            End Get
-        End Property
     End Class
 End Namespace
 
