@@ -57,7 +57,7 @@ Namespace C1.Win.C1FlexGrid
             _cols.Count = 10
             _vs.Visible = False : _hs.Visible = False
             _vs.Cursor = Cursors.Default : _hs.Cursor = Cursors.Default
-            _tb.Visible = False : _tb.BorderStyle = Windows.Forms.BorderStyle.None
+            _tb.Visible = False : _tb.BorderStyle = Windows.Forms.BorderStyle.None : _tb.AutoSize = False
             Controls.Add(_vs) : Controls.Add(_hs)
             AddHandler _vs.ValueChanged, Sub() SetScroll(_sx, _vs.Value)
             AddHandler _hs.ValueChanged, Sub() SetScroll(_hs.Value, _sy)
@@ -826,11 +826,11 @@ Namespace C1.Win.C1FlexGrid
                 End If
             End If
         End Sub
-        ' Column edge in a fixed row (or in row 0 when there is none) under x, y, or -1.
+        ' Column edge in a fixed row under x, y, or -1.
         Private Function ResizeColAt(ByVal x As Integer, ByVal y As Integer) As Integer
             If AllowResizing <> AllowResizingEnum.Columns AndAlso AllowResizing <> AllowResizingEnum.Both Then Return -1
             Dim h As Point = HitTest(x, y)
-            If h.Y < 0 OrElse h.Y >= Math.Max(1, Rows.Fixed) Then Return -1
+            If h.Y < 0 OrElse h.Y >= Rows.Fixed Then Return -1
             For c As Integer = 0 To Cols.Count - 1
                 Dim rc As Rectangle = CellRect(h.Y, c)
                 If rc.Width > 0 AndAlso Math.Abs(x - rc.Right) <= 3 AndAlso Cols(c).AllowResizing Then Return c
@@ -971,7 +971,7 @@ Namespace C1.Win.C1FlexGrid
         Private Function Chain(ByVal r As Integer, ByVal c As Integer, ByVal forPrint As Boolean) As List(Of CellStyle)
             Dim l As New List(Of CellStyle)
             Dim fixedCell As Boolean = r < Rows.Fixed OrElse c < Cols.Fixed
-            If Not forPrint AndAlso Not fixedCell Then
+            If Not forPrint AndAlso Not fixedCell AndAlso Not (_editing AndAlso r = _er AndAlso c = _ec) Then
                 Dim focused As Boolean = ContainsFocus
                 If r = _row AndAlso c = _col AndAlso focused Then l.Add(_styles.Focus)
                 Dim hl As Boolean = _highLight = HighLightEnum.Always OrElse (_highLight = HighLightEnum.WithFocus AndAlso focused)
