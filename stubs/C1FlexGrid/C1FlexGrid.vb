@@ -1,4 +1,4 @@
-' Stand-in for C1.Win.C1FlexGrid.C1FlexGrid (ComponentOne FlexGrid): an unbound or DataTable/DataView-bound cell grid drawn with GDI+.
+' Stand-in for C1.Win.C1FlexGrid.C1FlexGrid: an unbound or DataTable/DataView-bound cell grid drawn with GDI+.
 ' ColumnInfo format: "<Cols.Count>,<Cols.Fixed>" then per column "|<index>;<Prop>=<value>;..." with Prop Name, Caption, DataType (type name, e.g. System.Boolean) or Width; text after the first two numbers of the head is ignored.
 Imports System.ComponentModel
 Imports System.Drawing.Drawing2D
@@ -1075,7 +1075,11 @@ Namespace C1.Win.C1FlexGrid
             LayoutChanged()
         End Sub
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
-            If disposing Then Unbind()
+            If disposing AndAlso View IsNot Nothing Then
+                RemoveHandler View.ListChanged, AddressOf SourceChanged
+                RemoveHandler View.Table.Columns.CollectionChanged, AddressOf SourceChanged
+                View = Nothing
+            End If
             MyBase.Dispose(disposing)
         End Sub
     End Class

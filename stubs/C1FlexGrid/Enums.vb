@@ -1,4 +1,4 @@
-' Stand-in for C1.Win.C1FlexGrid (ComponentOne FlexGrid): enums, event arguments and the namespaces the program only imports.
+' Stand-in for C1.Win.C1FlexGrid: enums, event arguments and the namespaces the program only imports.
 Namespace C1.Win.C1FlexGrid
     Public Enum AggregateEnum
         None = 0

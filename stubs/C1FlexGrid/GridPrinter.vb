@@ -1,4 +1,4 @@
-' Stand-in for C1.Win.C1FlexGrid.GridPrinter (ComponentOne FlexGrid): a PrintDocument that prints the grid's rows page by page.
+' Stand-in for C1.Win.C1FlexGrid.GridPrinter: a PrintDocument that prints the grid's rows page by page.
 ' Header and Footer are tab-separated left/centre/right parts; {0} is the page number and {1} the page count.
 Imports System.Drawing.Printing
 

@@ -1,4 +1,4 @@
-' Stand-in for C1.Win.C1FlexGrid (ComponentOne FlexGrid): rows, columns and their collections.
+' Stand-in for C1.Win.C1FlexGrid: rows, columns and their collections.
 Namespace C1.Win.C1FlexGrid
     Public MustInherit Class RowCol
         Friend Grid As C1FlexGrid

@@ -1,4 +1,4 @@
-' Stand-in for C1.Win.C1FlexGrid (ComponentOne FlexGrid): cell styles, borders and cell ranges.
+' Stand-in for C1.Win.C1FlexGrid: cell styles, borders and cell ranges.
 Namespace C1.Win.C1FlexGrid
     Public Class CellBorder
         Friend Parent As CellBorder
