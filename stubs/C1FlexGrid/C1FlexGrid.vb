@@ -23,6 +23,7 @@ Namespace C1.Win.C1FlexGrid
         Private _resizeCol As Integer = -1, _resizeX, _resizeW As Integer
         Private _sortCol As Integer = -1, _sortDesc As Boolean
         Private _init As Integer
+        Private _moved As Boolean
         Private _source As Object
         Friend View As DataView
         Private _fixedBorder As Util.BaseControls.BorderStyleEnum = Util.BaseControls.BorderStyleEnum.Fixed3D
@@ -489,7 +490,7 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent BeforeRowColChange(Me, e)
             RaiseEvent BeforeSelChange(Me, e)
             If e.Cancel Then Return
-            _row = r : _col = c
+            _row = r : _col = c : _moved = True
             EnsureVisible(r, c)
             Invalidate()
             RaiseEvent RowColChange(Me, EventArgs.Empty)
@@ -1072,6 +1073,7 @@ Namespace C1.Win.C1FlexGrid
         End Sub
         Public Sub EndInit() Implements ISupportInitialize.EndInit
             If _init > 0 Then _init -= 1
+            If Not _moved Then _row = -1 : _col = -1
             LayoutChanged()
         End Sub
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)
