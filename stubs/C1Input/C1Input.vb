@@ -43,6 +43,14 @@ Namespace C1.Win.C1Input
         Public ReadOnly Property UIStrings As New UIStrings
     End Class
 
+    ' A button that leaves the keyboard focus where it is.
+    Friend Class NoFocusButton
+        Inherits Button
+        Public Sub New()
+            SetStyle(ControlStyles.Selectable, False)
+        End Sub
+    End Class
+
     ' A text box whose Value is kept apart from its Text when TextDetached is True.
     Public Class C1TextBox
         Inherits TextBox
@@ -126,19 +134,22 @@ Namespace C1.Win.C1Input
     Public Class C1DropDownControl
         Inherits C1TextBox
 
-        Private WithEvents btn As New Button
+        Private WithEvents btn As New NoFocusButton
         Private mButtons As DropDownControlButtonFlags
         Public Event ModalButtonClick As EventHandler
         Protected WithEvents Popup As New ToolStripDropDown
 
         Public Sub New()
-            btn.Dock = DockStyle.Right
-            btn.Width = 18
             btn.TabStop = False
             btn.Cursor = Cursors.Default
             btn.Visible = False
             Controls.Add(btn)
             Popup.AutoClose = True
+        End Sub
+
+        Protected Overrides Sub OnLayout(ByVal e As LayoutEventArgs)
+            MyBase.OnLayout(e)
+            btn.SetBounds(Width - 22, 0, 18, Height - 4)
         End Sub
 
         Public Property VisibleButtons As DropDownControlButtonFlags
@@ -238,6 +249,7 @@ Namespace C1.Win.C1Input
             ' A hidden editor opens its calendar under its visible parent.
             If Not o.Visible AndAlso o.Parent IsNot Nothing Then o = o.Parent
             Popup.Show(o, New Point(0, o.Height))
+            cal.Parent.Location = Point.Empty
         End Sub
 
         Private Sub cal_DateSelected(ByVal sender As Object, ByVal e As DateRangeEventArgs) Handles cal.DateSelected

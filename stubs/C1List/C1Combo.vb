@@ -90,7 +90,7 @@ Namespace C1.Win.C1List
         Implements ISupportInitialize
 
         Private WithEvents editor As New TextBox
-        Private WithEvents btn As New Button
+        Private WithEvents btn As New Global.C1.Win.C1Input.NoFocusButton
         Private WithEvents grid As New DataGridView
         Private WithEvents popup As New ToolStripDropDown
         Private ReadOnly host As ToolStripControlHost
@@ -292,7 +292,6 @@ Namespace C1.Win.C1List
             Else
                 view = Nothing
             End If
-            grid.DataSource = Nothing
             mSel = -1
             mCols.List.Clear()
             If view IsNot Nothing Then
@@ -374,9 +373,19 @@ Namespace C1.Win.C1List
 
         Public Sub OpenCombo()
             If popup.Visible OrElse editor.ReadOnly OrElse Not Enabled Then Return
-            grid.DataSource = view
             grid.ColumnHeadersVisible = ColumnHeaders
-            grid.RowTemplate.Height = Math.Max(ItemHeight, Font.Height + 4)
+            grid.Rows.Clear()
+            grid.Columns.Clear()
+            For Each c As C1DataColumn In mCols
+                grid.Columns.Add(c.DataField, c.Caption)
+            Next
+            For r As Integer = 0 To ListCount - 1
+                Dim cells(mCols.Count - 1) As Object
+                For c As Integer = 0 To mCols.Count - 1
+                    cells(c) = GetItemText(r, c)
+                Next
+                grid.Rows.Add(cells)
+            Next
             Dim w As Integer = 0
             For Each c As DataGridViewColumn In grid.Columns
                 c.SortMode = DataGridViewColumnSortMode.NotSortable
@@ -388,6 +397,7 @@ Namespace C1.Win.C1List
             If w > Width Then h += SystemInformation.HorizontalScrollBarHeight
             host.Size = New Size(Math.Max(Width, 60), h)
             popup.Show(Me, New Point(0, Height))
+            grid.Location = Point.Empty
             RaiseEvent Open(Me, EventArgs.Empty)
             ShowSelection()
         End Sub
@@ -434,8 +444,8 @@ Namespace C1.Win.C1List
             End If
         End Sub
 
-        Private Sub grid_SelectionChanged(ByVal sender As Object, ByVal e As EventArgs) Handles grid.SelectionChanged
-            If Not syncing AndAlso popup.Visible AndAlso grid.CurrentRow IsNot Nothing Then SelectedIndex = grid.CurrentRow.Index
+        Private Sub grid_KeyUp(ByVal sender As Object, ByVal e As KeyEventArgs) Handles grid.KeyUp
+            If grid.CurrentRow IsNot Nothing AndAlso (e.KeyCode = Keys.Up OrElse e.KeyCode = Keys.Down) Then SelectedIndex = grid.CurrentRow.Index
         End Sub
 
         Private Sub popup_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles popup.Closed
