@@ -43,6 +43,14 @@ Namespace C1.Win.C1Input
         Public ReadOnly Property UIStrings As New UIStrings
     End Class
 
+    Friend Module PopupKeys
+        ' Mono's WinForms keeps sending the keys to a closed drop-down; give them back to the form.
+        Friend Sub Release(ByVal dd As ToolStrip)
+            Dim p As Reflection.PropertyInfo = GetType(Application).GetProperty("KeyboardCapture", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)
+            If p IsNot Nothing AndAlso p.GetValue(Nothing, Nothing) Is dd Then p.SetValue(Nothing, Nothing, Nothing)
+        End Sub
+    End Module
+
     ' A button that leaves the keyboard focus where it is.
     Friend Class NoFocusButton
         Inherits Button
@@ -177,6 +185,10 @@ Namespace C1.Win.C1Input
 
         Public Sub CloseDropDown()
             Popup.Close()
+        End Sub
+
+        Private Sub Popup_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles Popup.Closed
+            PopupKeys.Release(Popup)
         End Sub
 
         Protected Overrides Sub Dispose(ByVal disposing As Boolean)

@@ -83,6 +83,20 @@ Namespace C1.Win.C1List
         End Function
     End Class
 
+    ' A drop-down that hands the keys it receives to the combo.
+    Friend Class KeyDropDown
+        Inherits ToolStripDropDown
+        Friend KeyHandler As Func(Of Keys, Boolean)
+        Protected Overrides Function ProcessDialogKey(ByVal keyData As Keys) As Boolean
+            If KeyHandler IsNot Nothing AndAlso KeyHandler(keyData) Then Return True
+            Return MyBase.ProcessDialogKey(keyData)
+        End Function
+        Protected Overrides Function ProcessCmdKey(ByRef msg As Message, ByVal keyData As Keys) As Boolean
+            If KeyHandler IsNot Nothing AndAlso KeyHandler(keyData) Then Return True
+            Return MyBase.ProcessCmdKey(msg, keyData)
+        End Function
+    End Class
+
     ' An edit box with a button; the button (or Down/F4) drops down a grid of the rows of DataSource (Normal mode) or
     ' of the items added (AddItem mode). Picking a row puts its DisplayMember cell into Text.
     Public Class C1Combo
@@ -92,7 +106,7 @@ Namespace C1.Win.C1List
         Private WithEvents editor As New TextBox
         Private WithEvents btn As New Global.C1.Win.C1Input.NoFocusButton
         Private WithEvents grid As New DataGridView
-        Private WithEvents popup As New ToolStripDropDown
+        Private WithEvents popup As New KeyDropDown
         Private ReadOnly host As ToolStripControlHost
         Private ReadOnly items As New DataTable("Items")
         Private view As DataView
@@ -161,6 +175,7 @@ Namespace C1.Win.C1List
             host.AutoSize = False
             popup.Padding = Padding.Empty
             popup.Items.Add(host)
+            popup.KeyHandler = AddressOf ListKey
             Size = New Size(120, 21)
         End Sub
 
@@ -449,25 +464,41 @@ Namespace C1.Win.C1List
         End Sub
 
         Private Sub popup_Closed(ByVal sender As Object, ByVal e As ToolStripDropDownClosedEventArgs) Handles popup.Closed
+            Global.C1.Win.C1Input.PopupKeys.Release(popup)
             RaiseEvent Close(Me, EventArgs.Empty)
+            ' Closed by the keyboard or by a pick: the keys go back to the edit box.
+            If e.CloseReason <> ToolStripDropDownCloseReason.AppClicked AndAlso e.CloseReason <> ToolStripDropDownCloseReason.AppFocusChange Then
+                lostPending = False
+                editor.Focus()
+            End If
             If lostPending AndAlso Not editor.Focused Then OnLostFocus(EventArgs.Empty)
             lostPending = False
         End Sub
 
-        Private Sub editor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles editor.KeyDown
-            Select Case e.KeyCode
-                Case Keys.F4, Keys.Down, Keys.Up
+        Private Function ListKey(ByVal k As Keys) As Boolean
+            Select Case k
+                Case Keys.F4, Keys.Down, Keys.Up, Keys.Alt Or Keys.Down
                     If Not popup.Visible Then
-                        If e.KeyCode <> Keys.Up Then OpenCombo()
+                        If k <> Keys.Up Then OpenCombo()
+                    ElseIf k = Keys.F4 Then
+                        CloseCombo()
                     Else
-                        SelectedIndex = Math.Max(0, Math.Min(ListCount - 1, mSel + If(e.KeyCode = Keys.Up, -1, 1)))
+                        SelectedIndex = Math.Max(0, Math.Min(ListCount - 1, mSel + If(k = Keys.Up, -1, 1)))
                     End If
-                    e.Handled = True
                 Case Keys.Enter
-                    If popup.Visible Then Pick(mSel) : e.Handled = True
+                    If Not popup.Visible Then Return False
+                    Pick(mSel)
                 Case Keys.Escape
-                    If popup.Visible Then CloseCombo() : e.Handled = True
+                    If Not popup.Visible Then Return False
+                    editor.Focus() : CloseCombo()
+                Case Else
+                    Return False
             End Select
+            Return True
+        End Function
+
+        Private Sub editor_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles editor.KeyDown
+            e.Handled = ListKey(e.KeyData)
             OnKeyDown(e)
         End Sub
 
