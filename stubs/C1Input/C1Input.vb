@@ -150,6 +150,9 @@ Namespace C1.Win.C1Input
         Public Sub New()
             btn.TabStop = False
             btn.Cursor = Cursors.Default
+            btn.BackColor = SystemColors.Control
+            btn.ForeColor = SystemColors.ControlText
+            btn.Padding = Padding.Empty
             btn.Visible = False
             Controls.Add(btn)
             Popup.AutoClose = True
@@ -204,17 +207,17 @@ Namespace C1.Win.C1Input
         Private WithEvents cal As New MonthCalendar
         Private WithEvents btnClear As New Button
         Private WithEvents btnToday As New Button
+        Private ReadOnly host As ToolStripControlHost
         Public ReadOnly Property Calendar As New DropDownCalendar
 
         Public Sub New()
             Dim pnl As New Panel
             cal.MaxSelectionCount = 1
-            cal.Location = New Point(0, 0)
-            pnl.Size = New Size(cal.Width, cal.Height + 26)
-            btnToday.SetBounds(2, cal.Height + 2, cal.Width \ 2 - 4, 22)
-            btnClear.SetBounds(cal.Width \ 2 + 2, cal.Height + 2, cal.Width \ 2 - 4, 22)
+            ' Mono draws no day numbers in a calendar with a small font.
+            cal.Font = New Font(FontFamily.GenericSansSerif, 12.0F)
             pnl.Controls.AddRange(New Control() {cal, btnToday, btnClear})
-            Dim host As New ToolStripControlHost(pnl)
+            host = New ToolStripControlHost(pnl)
+            host.AutoSize = False
             host.Margin = Padding.Empty
             host.Padding = Padding.Empty
             Popup.Padding = Padding.Empty
@@ -257,6 +260,11 @@ Namespace C1.Win.C1Input
             If Not IsDBNull(MyBase.Value) Then cal.SetDate(CDate(MyBase.Value))
             btnClear.Text = Calendar.UIStrings.Caption("&Clear")
             btnToday.Text = Calendar.UIStrings.Caption("&Today")
+            Dim sz As Size = cal.PreferredSize
+            cal.SetBounds(0, 0, sz.Width, sz.Height)
+            btnToday.SetBounds(2, sz.Height + 2, sz.Width \ 2 - 4, 24)
+            btnClear.SetBounds(sz.Width \ 2 + 2, sz.Height + 2, sz.Width \ 2 - 4, 24)
+            host.Size = New Size(sz.Width, sz.Height + 28)
             Dim o As Control = Me
             ' A hidden editor opens its calendar under its visible parent.
             If Not o.Visible AndAlso o.Parent IsNot Nothing Then o = o.Parent

@@ -388,6 +388,7 @@ Namespace C1.Win.C1List
 
         Public Sub OpenCombo()
             If popup.Visible OrElse editor.ReadOnly OrElse Not Enabled Then Return
+            host.Font = Font
             grid.ColumnHeadersVisible = ColumnHeaders
             grid.Rows.Clear()
             grid.Columns.Clear()
