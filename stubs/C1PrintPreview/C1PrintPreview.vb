@@ -23,6 +23,7 @@ Namespace C1.Win.C1PrintPreview
         Private ReadOnly lblPage As New ToolStripLabel
         Private WithEvents doc As PrintDocument
         Private pages, counting As Integer
+        Private printing As Boolean
 
         Public Sub New()
             ppc.Dock = DockStyle.Fill
@@ -88,7 +89,7 @@ Namespace C1.Win.C1PrintPreview
         End Sub
 
         Private Sub doc_EndPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles doc.EndPrint
-            If e.PrintAction = PrintAction.PrintToPreview Then
+            If Not printing AndAlso e.PrintAction <> PrintAction.PrintToPrinter Then
                 pages = counting
                 If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ShowPage)) Else ShowPage()
             End If
@@ -101,7 +102,13 @@ Namespace C1.Win.C1PrintPreview
         Friend Sub DoAction(ByVal a As ToolBarButtonActionEnum)
             Select Case a
                 Case ToolBarButtonActionEnum.FilePrint
-                    If doc IsNot Nothing Then doc.Print()
+                    If doc Is Nothing Then Return
+                    printing = True
+                    Try
+                        doc.Print()
+                    Finally
+                        printing = False
+                    End Try
                 Case ToolBarButtonActionEnum.GoFirst : StartPage = 0
                 Case ToolBarButtonActionEnum.GoPrev : StartPage -= 1
                 Case ToolBarButtonActionEnum.GoNext : StartPage += 1
