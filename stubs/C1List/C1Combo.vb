@@ -44,10 +44,6 @@ Namespace C1.Win.C1List
         Public Function CellText(ByVal row As Integer) As String
             Return owner.GetItemText(row, index)
         End Function
-
-        Public Function CellValue(ByVal row As Integer) As Object
-            Return owner.GetItemValue(row, index)
-        End Function
     End Class
 
     Public Class C1DataColumnCollection
@@ -372,12 +368,6 @@ Namespace C1.Win.C1List
                 syncing = False
                 RaiseEvent RowChange(Me, EventArgs.Empty)
             End Set
-        End Property
-
-        Public ReadOnly Property SelectedText As String
-            Get
-                Return editor.SelectedText
-            End Get
         End Property
 
         Public Sub SelectAll()
