@@ -4,31 +4,22 @@ Imports garroza.My
 
 ' The start: frmlogin opens the ledger and hands it to the main window.
 Public Class StartTests
-    Private Shared Function StartWith(password As String, ParamArray replies As Object()) As frmlogin
-        Ledger.Make()
-        Ui.Reset()
-        Ui.Answer(replies)
-        Dim start = MyProject.Forms.frmlogin
-        start.Show()
-        start.Txtpsw.Text = password
-        start.btnok.PerformClick()
-        Return start
-    End Function
-
     <Fact>
     Public Sub TheSeededUserReachesTheMainWindow()
-        Dim login = StartWith("", DialogResult.Cancel) ' Cancel closes the first-run print calibration
+        ' The first-run print calibration is left with 取消, and its question answered Yes
+        Dim login = Session.Start("", False, CType(Sub(f) CType(f, frmPrintAdjust).btncancel.PerformClick(), Action(Of Form)), DialogResult.Yes)
         Dim main = MyProject.Forms.frmmain
         Assert.True(Ui.WaitFor(Function() main.Visible AndAlso Not login.Visible))
         Assert.Equal("系统管理员", main.MyUser.Text)
         Assert.True(main.mycon.DataSource.EndsWith("garroza.AIS"))
-        Assert.Empty(Ui.Messages)
+        Assert.True(Ui.WaitFor(Function() Ui.Messages.Count = 1))
+        Assert.Equal("系统必须创建至少一个打印校准方案,请创建一个方案,是否退出？", Ui.Messages(0))
         main.Dispose()
     End Sub
 
     <Fact>
     Public Sub AWrongPasswordIsRefused()
-        Dim login = StartWith("x")
+        Dim login = Session.Start("x", True)
         Assert.True(Ui.WaitFor(Function() Ui.Messages.Count > 0))
         Assert.Equal("用户名或密码错误！", Ui.Messages(0))
         Assert.True(login.Visible)

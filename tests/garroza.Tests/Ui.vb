@@ -5,7 +5,7 @@ Imports System.Reflection
 ' Test helper: answers the program's modal windows so that a job's own handler runs to its end.
 ' Each reply is taken by the next modal window that opens: a DialogResult presses that button of a
 ' message box or closes a form with it, a String is typed into a file dialog, an Action(Of Form) fills
-' one of the program's own dialogs. A message box with no reply left is pressed with its first button.
+' one of the program's own dialogs (the windows it opens are answered in turn). A message box with no reply left is pressed with its first button.
 Public Class Ui
     Public Shared ReadOnly Messages As New List(Of String)
     Private Shared ReadOnly Replies As New Queue(Of Object)
@@ -45,10 +45,11 @@ Public Class Ui
             If kind = "MessageBoxForm" Then
                 Seen.Add(f)
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
-                Dim buttons = CType(f.GetType().GetField("buttons", Hidden).GetValue(f), Button())
-                Dim reply = If(Replies.Count > 0 AndAlso TypeOf Replies.Peek() Is DialogResult, Replies.Dequeue(), Nothing)
-                Dim pick = buttons.FirstOrDefault(Function(b) b IsNot Nothing AndAlso (reply Is Nothing OrElse b.DialogResult = CType(reply, DialogResult)))
-                pick.PerformClick()
+                If Replies.Count > 0 AndAlso TypeOf Replies.Peek() Is DialogResult Then
+                    f.DialogResult = CType(Replies.Dequeue(), DialogResult)
+                Else
+                    CType(f.GetType().GetField("buttons", Hidden).GetValue(f), Button())(0).PerformClick()
+                End If
             ElseIf Replies.Count > 0 Then
                 Seen.Add(f)
                 Dim reply = Replies.Dequeue()
@@ -58,12 +59,13 @@ Public Class Ui
                         f.DialogResult = CType(reply, DialogResult)
                     Else
                         CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), Control).Text = CStr(reply)
-                        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(owner), Button).PerformClick()
+                        Dim ok = CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(owner), Button)
+                        f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                     End If
                 ElseIf TypeOf reply Is DialogResult Then
                     f.DialogResult = CType(reply, DialogResult)
                 Else
-                    CType(reply, Action(Of Form))(f)
+                    f.BeginInvoke(CType(reply, Action(Of Form)), f) ' after this tick, so that the windows it opens are answered too
                 End If
             End If
         Next
