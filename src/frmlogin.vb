@@ -3,8 +3,8 @@ Imports System.IO
 
 ''' <summary>
 ''' The start form (the My.Forms instance) and, through DefInstance, the 打开账套 dialog. On success it
-''' sets frmmain.mycon and frmmain.MyUser before frmmain's Load runs. At start it then hides itself
-''' and closes when frmmain closes, which ends the program.
+''' sets frmmain.mycon and frmmain.MyUser before frmmain's Load runs. At start it then hides itself;
+''' the program ends when frmmain closes.
 ''' </summary>
 Public Class frmlogin
     Private Shared m_DefInstance As frmlogin
@@ -94,7 +94,9 @@ Public Class frmlogin
         Me.Close()
     End Sub
 
+    ' The program ends with the main window. Under Mono, Application.Exit (frmmain_Closing) disposes this
+    ' hidden start form before its quit message arrives, so the message loop would not end by itself.
     Private Sub frmmain_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs)
-        If Not Me.IsDisposed Then Me.Close()
+        End
     End Sub
 End Class
