@@ -80,12 +80,12 @@ Public Class frmfieldset
     Private Sub btnup_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnup.Click
         Try
             Dim li1 As Int16 = CheckedListBox1.SelectedIndex
-            ' The inserted copy sits above the selection, so the selection moves to s+1. For s=3:
-            ' the copy goes to 2, the original moves to 4, the check state is copied from 4, and 4
-            ' is removed.
-            CheckedListBox1.Items.Insert(CheckedListBox1.SelectedIndex - 1, CheckedListBox1.SelectedItem)
-            CheckedListBox1.SetItemChecked(CheckedListBox1.SelectedIndex - 2, CheckedListBox1.GetItemChecked(CheckedListBox1.SelectedIndex))
-            CheckedListBox1.Items.RemoveAt(CheckedListBox1.SelectedIndex)
+            ' For s=3: the copy goes to 2, the original (now at 4) is removed, and the copy gets its
+            ' check state.
+            Dim ck As Boolean = CheckedListBox1.GetItemChecked(li1)
+            CheckedListBox1.Items.Insert(li1 - 1, CheckedListBox1.Items(li1))
+            CheckedListBox1.Items.RemoveAt(li1 + 1)
+            CheckedListBox1.SetItemChecked(li1 - 1, ck)
             ' li1 keeps the starting index because the removal changes SelectedIndex. Setting it
             ' here refreshes the buttons.
             CheckedListBox1.SelectedIndex = li1 - 1
@@ -100,11 +100,12 @@ Public Class frmfieldset
         Try
             Dim li1 As Int16 = CheckedListBox1.SelectedIndex
 
-            ' The copy goes below, so the selection stays at s. For s=1: the copy goes to 3, the
-            ' original at 1 is removed, and the copy ends at 2.
-            CheckedListBox1.Items.Insert(CheckedListBox1.SelectedIndex + 2, CheckedListBox1.SelectedItem)
-            CheckedListBox1.SetItemChecked(CheckedListBox1.SelectedIndex + 2, CheckedListBox1.GetItemChecked(CheckedListBox1.SelectedIndex))
-            CheckedListBox1.Items.RemoveAt(CheckedListBox1.SelectedIndex)
+            ' For s=1: the copy goes to 3, the original at 1 is removed, and the copy ends at 2 with
+            ' its check state.
+            Dim ck As Boolean = CheckedListBox1.GetItemChecked(li1)
+            CheckedListBox1.Items.Insert(li1 + 2, CheckedListBox1.Items(li1))
+            CheckedListBox1.Items.RemoveAt(li1)
+            CheckedListBox1.SetItemChecked(li1 + 1, ck)
             CheckedListBox1.SelectedIndex = li1 + 1
         Catch ex As Exception
             MsgBox(ex.Message)
