@@ -1,3 +1,4 @@
+Imports garroza.My
 Imports System.IO
 Imports System.Reflection
 Imports C1.Win.C1FlexGrid
@@ -28,7 +29,7 @@ Public Class IntegrateTests
         Return OpenAgain(True, query, job, more)
     End Function
     Private Shared Function OpenAgain(fresh As Boolean, query As Boolean, job As Action(Of frmintegrate), ParamArray more As Object()) As frmintegrate
-        If fresh Then Session.LogIn() : Seed()
+        If fresh Then MyProject.Forms.frmmain = Nothing : MyProject.Forms.frmlogin = Nothing : Session.LogIn() : Seed()
         Dim grid As frmintegrate = Nothing
         Dim replies As New List(Of Object) From {
             CType(Sub(f)
