@@ -213,6 +213,7 @@ Partial Public Class frmintegrate
 
                             If colindex > 1 Then
                                 dv.RowFilter = "控件名称='" & Mcell & "'" & "and 票据模板名称='" & titlestr1 & "'"
+                                Minrow = mytable.Rows.Count - dv(0).Item("查询表数据").Split("|").Length
                                 For Each str As String In dv(0).Item("查询表数据").Split("|")
                                     mytable.Rows(Minrow).Item(colindex) = str
                                     Minrow = Minrow + 1
@@ -243,6 +244,7 @@ Partial Public Class frmintegrate
                             End If
                             If frame > 1 Then
                                 dv.RowFilter = "控件名称='" & Mcell & "'" & "and 票据模板名称='" & titlestr1 & "'"
+                                Minrow = mytable.Rows.Count - dv(0).Item("查询表数据").Split("|").Length
                                 For Each str As String In dv(0).Item("查询表数据").Split("|")
                                     mytable.Rows(Minrow).Item(frame) = str
                                     Minrow = Minrow + 1

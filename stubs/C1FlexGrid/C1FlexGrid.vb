@@ -824,6 +824,7 @@ Namespace C1.Win.C1FlexGrid
                     e.Handled = True
                     Dim ke As New KeyPressEditEventArgs(_row, _col, e.KeyChar)
                     RaiseEvent KeyPressEdit(Me, ke)
+                    If ke.Handled AndAlso _editor IsNot Nothing Then _editor.Text = ""
                 End If
             End If
         End Sub

@@ -80,14 +80,16 @@ Public Class IntegrateTests
     Public Sub CancelReloadsClosingAsksAndAPipeIsRefused()
         Dim typed As String = Nothing, reloaded As Object = Nothing
         Dim g = Open(True, Sub(f)
-                               f.C1FlexGrid1(1, 0) = "改"
+                               f.C1FlexGrid1.Select(1, 0)
+                               f.btndelrow.PerformClick()
                                f.btncancel.PerformClick()
                                reloaded = f.C1FlexGrid1(1, 0)
-                               f.C1FlexGrid1(1, 0) = "改"
+                               f.C1FlexGrid1.Select(2, 0)
+                               f.btndelrow.PerformClick()
                            End Sub, DialogResult.Yes)
         Assert.Equal("甲", reloaded)
         Assert.Equal("是否保存对票据查询的更改？", Ui.Messages.Last())
-        Assert.Equal("改|乙|丙", Stored("收款人", "查询表数据"))
+        Assert.Equal("甲|丙", Stored("收款人", "查询表数据"))
         Ui.Reset()
         Open(False, Sub(f)
                         f.btnaddrow.PerformClick()
