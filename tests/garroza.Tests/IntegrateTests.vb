@@ -29,12 +29,7 @@ Public Class IntegrateTests
         Return OpenAgain(True, query, job, more)
     End Function
     Private Shared Function OpenAgain(fresh As Boolean, query As Boolean, job As Action(Of frmintegrate), ParamArray more As Object()) As frmintegrate
-        ' The native stand-ins beside the shadow-copied program, where Mono looks for imm32.dll
-        Dim bin = Path.GetDirectoryName(GetType(frmnote).Assembly.Location)
-        For Each so In Directory.GetFiles(AppDomain.CurrentDomain.BaseDirectory, "lib*.so")
-            If Not File.Exists(Path.Combine(bin, Path.GetFileName(so))) Then File.Copy(so, Path.Combine(bin, Path.GetFileName(so)))
-        Next
-        If fresh Then MyProject.Forms.frmmain = Nothing : MyProject.Forms.frmlogin = Nothing : Session.LogIn() : Seed()
+        If fresh Then Session.LogIn() : Seed()
         Dim grid As frmintegrate = Nothing
         Dim replies As New List(Of Object) From {
             CType(Sub(f)

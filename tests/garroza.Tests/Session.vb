@@ -2,9 +2,11 @@ Imports garroza.My
 
 ' Test helper: the program's start on a fresh ledger, as a user does it, and SQL on that ledger.
 Public Class Session
-    ' Makes a ledger, shows the start form (frmlogin) and presses 确定 with the seeded user. A
+    ' Makes a ledger, shows a new start form (frmlogin) and presses 确定 with the seeded user. A
     ' calibration row for the default printer skips the first-run print calibration.
     Public Shared Function Start(password As String, calibrated As Boolean, ParamArray replies As Object()) As frmlogin
+        MyProject.Forms.frmmain = Nothing
+        MyProject.Forms.frmlogin = Nothing
         Ledger.Make()
         If calibrated Then Execute("INSERT INTO 打印校准表(打印机名称) VALUES (?)", New Drawing.Printing.PrinterSettings().PrinterName)
         Ui.Reset()
