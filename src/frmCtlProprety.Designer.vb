@@ -36,7 +36,7 @@ Partial Class frmCtlProprety
         Me.flex.Cols(0).Width = 110
         Me.flex.Cols(0).AllowEditing = False
         Me.flex.Cols(1).Caption = "值"
-        Me.flex.Cols(1).Width = 125
+        Me.flex.Cols(1).Width = 110
         Me.flex.Dock = System.Windows.Forms.DockStyle.Fill
         Me.flex.Location = New System.Drawing.Point(0, 0)
         Me.flex.Name = "flex"

@@ -170,6 +170,11 @@ Public Class frmCtlProprety
         End Try
     End Sub
 
+    ' Shown again above the page: Mono leaves an MDI child that is shown again beneath the others.
+    Private Sub frmCtlProprety_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Visible Then BringToFront()
+    End Sub
+
     ' Closing the panel only hides it; frmnotesetup shows it again.
     Private Sub frmCtlProprety_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         If e.CloseReason = CloseReason.UserClosing Then

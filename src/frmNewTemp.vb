@@ -59,8 +59,8 @@ Public Class frmNewTemp
                 ' An image inside the current directory's 背景图片 folder is stored as a relative
                 ' path, so File.Exists in btnok_Click resolves it against the current directory.
                 ' Any other image is stored as an absolute path.
-                If Path.GetDirectoryName(OpenFileDialog1.FileName) = Directory.GetCurrentDirectory & "\背景图片" Then
-                    Backimage.Value = "背景图片\" & Path.GetFileName(OpenFileDialog1.FileName)
+                If Path.GetDirectoryName(OpenFileDialog1.FileName) = Path.Combine(Directory.GetCurrentDirectory, "背景图片") Then
+                    Backimage.Value = "背景图片/" & Path.GetFileName(OpenFileDialog1.FileName)
                 Else
                     Backimage.Value = OpenFileDialog1.FileName
                 End If

@@ -240,9 +240,8 @@ Partial Public Class frmnotesetup
                     Case "标签格式"
                         MDIchild.Controls.Item(Tmbmx.DataTable.Rows.Item(MyPropretyrowsel)("控件名称")).Datelabel = frmCtlProprety.flex(frmCtlProprety.flex.RowSel, 1)
                         Tmbmx.DataTable.Rows(MyPropretyrowsel)("MT3") = frmCtlProprety.flex(frmCtlProprety.flex.RowSel, 1)
-                        ' This copies Itemwidth to the row three below 标签格式, the same way as after
-                        ' a date type change.
-                        frmCtlProprety.flex(frmCtlProprety.flex.RowSel + 3, 1) = MDIchild.Controls.Item(Tmbmx.DataTable.Rows.Item(MyPropretyrowsel)("控件名称")).Itemwidth
+                        ' This copies Itemwidth to 项目间隔, the row below 标签格式.
+                        frmCtlProprety.flex(frmCtlProprety.flex.RowSel + 1, 1) = MDIchild.Controls.Item(Tmbmx.DataTable.Rows.Item(MyPropretyrowsel)("控件名称")).Itemwidth
                     Case "项目间隔"
                         MDIchild.Controls.Item(Tmbmx.DataTable.Rows.Item(MyPropretyrowsel)("控件名称")).Itemwidth = frmCtlProprety.flex(frmCtlProprety.flex.RowSel, 1)
                         Tmbmx.DataTable.Rows(MyPropretyrowsel)("MT4") = frmCtlProprety.flex(frmCtlProprety.flex.RowSel, 1)
@@ -338,7 +337,7 @@ Partial Public Class frmnotesetup
                         ' 9.
                         For Each flag As String In "亿;千万;百万;十万;万;千;百;十;元;角;分".Split(";"c)
                             If flag = frmCtlProprety.flex(frmCtlProprety.flex.RowSel, 1) Then
-                                MDIchild.Controls.Item(Tmbmx.DataTable.Rows.Item(MyPropretyrowsel)("控件名称")).lowdigit = i
+                                MDIchild.Controls.Item(Tmbmx.DataTable.Rows.Item(MyPropretyrowsel)("控件名称")).lowdigit = i + 2
                                 Tmbmx.DataTable.Rows(MyPropretyrowsel)("MT3") = i
                                 Exit For
                             End If

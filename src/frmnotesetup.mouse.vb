@@ -7,6 +7,15 @@ Partial Public Class frmnotesetup
     Dim startsize As System.Drawing.Size
     Dim bandstart As System.Drawing.Point
 
+    ' Mono draws no text in a 6×6 label: the handles colorframe adds are filled with their colour instead.
+    Private Sub frmnotesetup_Handles(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        AddHandler MDIchild.ControlAdded, AddressOf showhandle
+    End Sub
+
+    Private Sub showhandle(ByVal sender As Object, ByVal e As ControlEventArgs)
+        If e.Control.Name = "" AndAlso TypeOf e.Control Is Label Then e.Control.BackColor = e.Control.ForeColor
+    End Sub
+
     ''' <summary>
     ''' Reads a stored font "name,size,style" such as "宋体,9,常规"; style is 常规, 斜体, 粗体 or 粗斜体.
     ''' </summary>
