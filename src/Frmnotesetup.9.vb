@@ -20,7 +20,7 @@ Partial Public Class frmnotesetup
 
             btnable(False)
 
-            ' Each row's 控件名称 must name a control on MDIchild. Otherwise Item returns Nothing and
+            ' Each live row's 控件名称 must name a control on MDIchild. Otherwise Item returns Nothing and
             ' the exception message box is shown.
             For idxmx = 0 To Tmbmx.DataTable.Rows.Count - 1
                 ' AutoScrollPosition is zero or negative, so subtracting it stores the position in
