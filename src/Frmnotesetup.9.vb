@@ -23,6 +23,7 @@ Partial Public Class frmnotesetup
             ' Each live row's 控件名称 must name a control on MDIchild. Otherwise Item returns Nothing and
             ' the exception message box is shown.
             For idxmx = 0 To Tmbmx.DataTable.Rows.Count - 1
+                If Tmbmx.DataTable.Rows(idxmx).RowState = DataRowStateEnum.Deleted Then Continue For
                 ' AutoScrollPosition is zero or negative, so subtracting it stores the position in
                 ' unscrolled form coordinates. For example, Left 50 with the form scrolled 100
                 ' right gives X = -100, and 150 is stored.
