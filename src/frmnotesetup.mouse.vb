@@ -138,7 +138,7 @@ Partial Public Class frmnotesetup
             Displaystatus.Text = Mycontrol
             If islocked(ctl.Name) Then btnlock.Text = "解锁" Else btnlock.Text = "加锁"
             showplace(ctl.Left, ctl.Top, ctl.Width, ctl.Height)
-            p = Control.MousePosition
+            p = CType(sender, Control).PointToScreen(e.Location)
             p1 = ctl.Location
             startsize = ctl.Size
             ctlmove = False
@@ -169,15 +169,16 @@ Partial Public Class frmnotesetup
                 Exit Sub
             End If
             If e.Button <> MouseButtons.Left Or consel Is Nothing Or dragpos = EnumMousePointPosition.MouseSizeNone Then Exit Sub
-            Dim dx As Integer = Control.MousePosition.X - p.X
-            Dim dy As Integer = Control.MousePosition.Y - p.Y
+            Dim m As Point = CType(sender, Control).PointToScreen(e.Location)
+            Dim dx As Integer = m.X - p.X
+            Dim dy As Integer = m.Y - p.Y
             If dx = 0 And dy = 0 Then Exit Sub
             If Not FrameVisible Then
                 removeframes()
                 FrameVisible = True
             End If
             If dragpos = EnumMousePointPosition.MouseDrag Then
-                p = Control.MousePosition
+                p = m
                 For Each n As String In Mycontrol.Split(";")
                     If MDIchild.Controls.ContainsKey(n) AndAlso Not islocked(n) Then
                         MDIchild.Controls(n).Location = New Point(MDIchild.Controls(n).Left + dx, MDIchild.Controls(n).Top + dy)
