@@ -191,6 +191,7 @@ Public Class DesignerTests
         Dim a = Draw(d, d.btnLabel, New Rectangle(10, 10, 100, 20))
         Dim b = Draw(d, d.btnLabel, New Rectangle(10, 50, 100, 20))
         Dim c = Draw(d, d.btnLabel, New Rectangle(200, 150, 50, 20))
+        d.btnsave.PerformClick()
         Drag(a, 5, 5)
         GetType(Control).GetMethod("OnKeyDown", Hidden).Invoke(Page(d), {New KeyEventArgs(Keys.ControlKey Or Keys.Control)})
         Drag(b, 5, 5)
@@ -210,7 +211,7 @@ Public Class DesignerTests
         d.btndelcon.PerformClick()
         Assert.False(Page(d).Controls.ContainsKey("标签2"))
         d.btnsave.PerformClick()
-        Assert.Equal({"确定删除控件'标签2'吗？", "删除成功！", "保存成功！"}, Ui.Messages)
+        Assert.Equal({"保存成功！", "确定删除控件'标签2'吗？", "删除成功！", "保存成功！"}, Ui.Messages)
         Assert.Equal("标签0 30 15 100,标签1 30 55 130", Session.Execute("SELECT group_concat(控件名称||' '||M左边距||' '||M顶边距||' '||M宽度, ',') FROM 模板明细表"))
         d.Dispose()
     End Sub
