@@ -8,12 +8,11 @@ Public Class DesignerTests
     Implements IDisposable
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ' The next test logs in afresh: the hidden start form would keep this test's ledger.
+    ' Windows a test leaves open don't outlive it.
     Public Sub Dispose() Implements IDisposable.Dispose
         For Each f In Application.OpenForms.Cast(Of Form).ToArray()
             f.Dispose()
         Next
-        MyProject.Forms.frmlogin.Dispose()
     End Sub
 
     ' A 支票 template on a 400×200 picture in 背景图片, 200×100 mm, landscape.
@@ -23,11 +22,6 @@ Public Class DesignerTests
         End Using
         Session.Execute("INSERT INTO 票据模板表(票据种类,票据模板名称,背景图片,页宽,页高,横向,所属上级) VALUES ('支票',?,'背景图片/t.jpg',200,100,1,'P')", name)
     End Sub
-
-    ' The messages shown, less the input-method call's (imm32 is not found beside the test run's copy of the program).
-    Private Shared Function Shown() As String()
-        Return Ui.Messages.Where(Function(m) Not m.StartsWith("imm32")).ToArray()
-    End Function
 
     Private Shared Function Act(a As Action(Of Form)) As Object
         Return a
@@ -116,8 +110,8 @@ Public Class DesignerTests
                           n.btnok.PerformClick()
                       End Sub), pic, DialogResult.Yes)
         OpenManager(main)
-        Assert.Equal({"模板名称不能为空！", "请选择一个上级或新增一个上级！", "指定模板图片不存在！"}, Shown().Take(3))
-        Assert.StartsWith("背景图片宽/高的比例为：1.6；页宽/高的比例为：1", Shown()(3))
+        Assert.Equal({"模板名称不能为空！", "请选择一个上级或新增一个上级！", "指定模板图片不存在！"}, Ui.Messages.Take(3))
+        Assert.StartsWith("背景图片宽/高的比例为：1.6；页宽/高的比例为：1", Ui.Messages(3))
         Assert.Equal("背景图片/EPSON630K(横向).jpg", Session.Execute("SELECT 背景图片 FROM 票据模板表 WHERE 票据模板名称='T1' AND 票据种类='支票' AND 所属上级='P'"))
         main.Dispose()
     End Sub
@@ -148,7 +142,7 @@ Public Class DesignerTests
                           c.btnok.PerformClick()
                       End Sub))
         OpenManager(main)
-        Assert.Equal({"票据模板名称不能为空！", "票据模板'S'已存在！"}, Shown())
+        Assert.Equal({"票据模板名称不能为空！", "票据模板'S'已存在！"}, Ui.Messages)
         Assert.Equal("b|0", Session.Execute("SELECT group_concat(控件名称||'|'||M加锁) FROM 模板明细表 WHERE 票据模板名称='S2'"))
         Assert.Equal("", Session.Execute("SELECT 模板公式 FROM 票据模板表 WHERE 票据模板名称='S2'"))
         main.Dispose()
