@@ -7,7 +7,7 @@ Public Class Mycombo
     ''' change the starting size used when shrinking text.
     ''' </summary>
     Friend oldFont As Font = Me.Font
-    Private MyText As String
+    Private MyText As String = ""
     Private MyValue As String
     Private Mydesign As Boolean
     Private MyRead As Boolean

@@ -1,4 +1,4 @@
-Imports System.IO
+﻿Imports System.IO
 
 Partial Public Class frmnote
     Inherits System.Windows.Forms.Form
@@ -56,8 +56,8 @@ Partial Public Class frmnote
                     Mytext1.Reducefont = Math.Abs(CInt(Tmbmx.Rows(i).Item("MC3")))
                     Mytext1.ReadOnly = Math.Abs(CInt(Tmbmx.Rows(i).Item("MC4")))
                     Mytext1.ClearText = Math.Abs(CInt(Tmbmx.Rows(i).Item("MC5")))
-                    Mytext1.MyCustomFormat = Tmbmx.Rows(i).Item("MT1")
                     Mytext1.CustomFormat = Tmbmx.Rows(i).Item("MT2")
+                    Mytext1.MyCustomFormat = Tmbmx.Rows(i).Item("MT1")
                     Mytext1.Prefix = Tmbmx.Rows(i).Item("MT5")
                     Mytext1.MyTextAlign = Tmbmx.Rows(i).Item("MT3") + Tmbmx.Rows(i).Item("MT4")
                     Mytext1.TabIndex = Tmbmx.Rows(i).Item("TAB")
