@@ -1,0 +1,80 @@
+Imports garroza.My
+Imports System.Drawing
+Imports System.Linq
+
+' The bill form (frmnote) on a template with a field of every kind, opened as the main window opens it.
+Public Class BillFormTests
+    Private Const Seed As String =
+        "INSERT INTO 票据模板表(票据种类,票据模板名称,背景图片,是否打印背景图片,页宽,页高,横向,模板公式,票据号码) VALUES ('支票','测试票据','bg.jpg',1,200,100,1,'[金额]=[单价]*[数量];[合计]=[金额]+[运费];[金额明细]=[合计];[大写]=[合计];[大写间隔]=[合计]','NO001;NO002;NO003');" & vbLf &
+        "INSERT INTO 资料表(属性,数值,所属选项卡,列名,排序位置) VALUES ('T','单位','','',0),('F','甲公司|乙公司|丙公司','单位','名称',1),('F','111|222|333','单位','账号',2);" & vbLf &
+        "INSERT INTO 模板明细表(票据模板名称,控件名称,M控件类型,M左边距,M顶边距,M宽度,M高度,M预置数据,MC1,MC2,MC3,MC4,MC5,MT1,MT2,MT3,MT4,MT5,MT6,关联表名称,关联表字段,分组,p左边距,p顶边距,p宽度,p高度,p字符间隔,TAB,查询表位置,套打表位置) VALUES" & vbLf &
+        "('测试票据','出票日期','日期',40,20,240,24,NULL,0,0,1,1,0,'贰零零柒年零壹月零壹日','yyyy年MM月dd日','__年__月__日','50','','','','','',10,5,60,6,15,1,1,1)," & vbLf &
+        "('测试票据','号码','下拉框',560,20,160,24,'',1,0,0,1,0,'预置数据','','居中','靠左','','','','','',140,5,40,6,0,2,2,2)," & vbLf &
+        "('测试票据','收款人','下拉框',40,60,200,24,'',1,0,0,0,0,'关联数据源','','居中','靠左','','','单位','名称','1',10,15,50,6,0,3,3,3)," & vbLf &
+        "('测试票据','账号','编辑框',300,60,200,24,'',0,1,0,0,0,'文本','','居中','靠左','','','单位','账号','1',75,15,50,6,0,4,4,4)," & vbLf &
+        "('测试票据','单价','编辑框',40,100,100,24,'0.00',0,1,0,0,0,'数值','0.00','居中','靠右','','','','','',10,25,25,6,0,5,5,5)," & vbLf &
+        "('测试票据','数量','编辑框',160,100,100,24,'0.00',0,1,0,0,0,'数值','0.00','居中','靠右','','','','','',40,25,25,6,0,6,6,6)," & vbLf &
+        "('测试票据','金额','编辑框',280,100,100,24,'0.00',0,1,0,0,0,'数值','0.00','居中','靠右','','','','','',70,25,25,6,0,7,7,7)," & vbLf &
+        "('测试票据','运费','编辑框',400,100,100,24,'0.00',0,1,0,0,0,'数值','0.00','居中','靠右','','','','','',100,25,25,6,0,8,8,8)," & vbLf &
+        "('测试票据','合计','标签',40,135,120,24,'0.00',1,0,0,0,0,'自定义格式','0.00','居中','靠右','','','','','',10,34,30,6,0,9,9,9)," & vbLf &
+        "('测试票据','大写','标签',180,135,320,24,'0.00',1,0,0,0,0,'中文大写','','居中','靠左','人民币','','','','',45,34,80,6,0,10,10,10)," & vbLf &
+        "('测试票据','金额明细','金额明细',520,100,220,48,'0.00',0,0,1,1,0,'￥','15','11','','','','','','',130,25,55,12,5,11,11,11)," & vbLf &
+        "('测试票据','大写间隔','间隔框',40,180,400,30,'',0,0,1,0,1,'金额间隔','5','10','9','×','16','','','',10,45,100,7,8,12,12,12)," & vbLf &
+        "('测试票据','现金','检查框',480,180,24,24,'',0,1,0,1,0,'√空','方式','','','','','','','',120,45,6,6,0,13,13,13)," & vbLf &
+        "('测试票据','转账','检查框',520,180,24,24,'',0,1,0,1,0,'√空','方式','','','','','','','',130,45,6,6,0,14,14,14)," & vbLf &
+        "('测试票据','用途','编辑框',40,230,300,24,'货款',0,1,0,0,0,'文本','','居中','靠左','','','','','',10,57,75,6,0,15,15,15)," & vbLf &
+        "('测试票据','邮编','间隔框',400,230,200,24,'',0,0,0,0,1,'编码','5','10','6','×','16','','','',100,57,50,6,8,16,16,16)," & vbLf &
+        "('测试票据','印章','图片',600,260,80,80,'',0,0,0,0,0,'seal.png','1','','','','','','','',150,65,20,20,0,17,20,20)," & vbLf &
+        "('测试票据','条码','条形码',300,300,200,60,'',1,0,0,0,0,'15','012345678905','','默认','','','','','',75,75,50,15,0,18,18,18)," & vbLf &
+        "('测试票据','说明','标签',40,300,200,24,'测试',0,0,0,0,0,'文本','','居中','靠左','','','','','',10,75,50,6,0,19,19,19);" & vbLf
+
+    ' Seeds the template, puts its name in the main window's grid cell and double-clicks it; act runs on the open bill.
+    Private Shared Sub OpenBill(act As Action(Of frmnote), ParamArray replies As Object())
+        Dim main = Session.LogIn()
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "背景图片", "EPSON630K(横向).jpg"), "bg.jpg")
+        For Each q In Seed.Split(New String() {";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
+            Session.Execute(q)
+        Next
+        Session.Execute("UPDATE 票据模板表 SET 背景图片=?", IO.Path.GetFullPath("bg.jpg"))
+        Dim replyList As New List(Of Object)
+        replyList.Add(CType(Sub(f As Form)
+                                Try
+                                    act(CType(f, frmnote))
+                                Finally
+                                    f.Close()
+                                End Try
+                            End Sub, Action(Of Form)))
+        replyList.AddRange(replies)
+        Ui.Answer(replyList.ToArray())
+        main.Myflex(main.Myflex.RowSel, main.Myflex.ColSel) = "测试票据"
+        GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.Myflex, {EventArgs.Empty})
+        main.Dispose()
+    End Sub
+
+    Private Shared Function Field(f As frmnote, name As String) As Control
+        Return f.BackPanel.Controls(name)
+    End Function
+
+    Private Shared Sub Enter(f As frmnote, name As String, v As String)
+        Dim box = CType(Field(f, name), Mytextbox)
+        box.Focus()
+        Application.DoEvents()
+        box.Value = v
+    End Sub
+
+    <Fact>
+    Public Sub TheBillOpensWithEveryFieldAtItsPlace()
+        Dim kinds As New List(Of String), text = "", msgs = "", bg As Image = Nothing, loc As Point
+        OpenBill(Sub(f)
+                     For Each c As Control In f.BackPanel.Controls
+                         kinds.Add(c.GetType().Name)
+                     Next
+                     text = Field(f, "说明").Text : bg = f.BackPanel.BackgroundImage : loc = Field(f, "收款人").Location : msgs = String.Join("/", Ui.Messages)
+                 End Sub)
+        Assert.Equal(19, kinds.Count)
+        Assert.Equal({"Mydate", "Mycombo", "Mylabel", "Mytextbox", "Mymoney", "Myspace", "Mycheckbox", "Myimage", "Mybarcode"}.OrderBy(Function(s) s), kinds.Distinct().OrderBy(Function(s) s))
+        Assert.Equal("测试", text)
+        Assert.NotNull(bg)
+        Assert.Equal(New Point(40, 60), loc)
+    End Sub
+End Class
