@@ -287,6 +287,7 @@ Public Class Mylabel
                 ' A zero in the 元 or 万 slot still needs its unit when higher digits exist.
                 If Len(Mystr) > 3 And MyTxt(9) = "零" Then MyTxt(9) = "元"
                 If Len(Mystr) > 7 And MyTxt(5) = "零" Then MyTxt(5) = "万"
+                If Len(Mystr) > 11 And MyTxt(1) = "零" Then MyTxt(1) = "亿"
                 If MyTxt(11) = "零" Then MyTxt(11) = "零分"
                 upmoney = upmoney & MyTxt(i)
                 ' These replacements run on the growing string on every pass, merging zeros before

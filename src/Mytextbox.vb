@@ -271,6 +271,7 @@ Public Class Mytextbox
                 ' reaches that slot.
                 If Len(x1) > 3 And s(9) = "零" Then s(9) = "元"
                 If Len(x1) > 7 And s(5) = "零" Then s(5) = "万"
+                If Len(x1) > 11 And s(1) = "零" Then s(1) = "亿"
                 If s(11) = "零" Then s(11) = "零分"
 
                 s0 = s0 & s(m)

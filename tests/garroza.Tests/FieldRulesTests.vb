@@ -7,6 +7,8 @@ Public Class FieldRulesTests
     <InlineData("100000001.00", "壹亿零壹元整")>
     <InlineData("1234.56", "壹仟贰佰叁拾肆元伍角陆分")>
     <InlineData("9900000000.00", "玖拾玖亿元整")>
+    <InlineData("1000000000.00", "壹拾亿元整")>
+    <InlineData("1050000000.00", "壹拾亿伍仟万元整")>
     Public Sub AmountsInChineseCapitals(v As String, words As String)
         Dim l As New Mylabel With {.MyCustomFormat = "中文大写"}
         l.Value = v
