@@ -55,13 +55,6 @@ Public Class BillFormTests
         Return f.BackPanel.Controls(name)
     End Function
 
-    Private Shared Sub Enter(f As frmnote, name As String, v As String)
-        Dim box = CType(Field(f, name), Mytextbox)
-        box.Focus()
-        Application.DoEvents()
-        box.Value = v
-    End Sub
-
     <Fact>
     Public Sub TheBillOpensWithEveryFieldAtItsPlace()
         Dim kinds As New List(Of String), text = "", msgs = "", bg As Image = Nothing, loc As Point
