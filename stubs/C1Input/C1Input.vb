@@ -71,6 +71,25 @@ Namespace C1.Win.C1Input
         Public Property FormatType As FormatTypeEnum
         Public Property EmptyAsNull As Boolean
         Public Property VerticalAlign As VerticalAlignEnum
+        Private mMultiline As Boolean
+
+        ' Mono sizes a single-line box to its font whatever AutoSize says: without AutoSize the box
+        ' stays multi-line underneath (no wrap) and keeps the height it is given.
+        Public Shadows Property Multiline As Boolean
+            Get
+                Return mMultiline
+            End Get
+            Set(ByVal v As Boolean)
+                mMultiline = v
+                WordWrap = v
+                MyBase.Multiline = v OrElse Not AutoSize
+            End Set
+        End Property
+
+        Protected Overrides Sub OnAutoSizeChanged(ByVal e As EventArgs)
+            MyBase.Multiline = mMultiline OrElse Not AutoSize
+            MyBase.OnAutoSizeChanged(e)
+        End Sub
 
         Public Property Value As Object
             Get
