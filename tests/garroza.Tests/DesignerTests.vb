@@ -278,6 +278,18 @@ Public Class DesignerTests
         Assert.Equal("标签0", Session.Execute("SELECT group_concat(控件名称) FROM 模板明细表"))
     End Sub
 
+    ' A single-line edit box keeps its stored height when the template is opened and saved again.
+    <Fact>
+    Public Sub AReopenedEditBoxIsSavedWithItsHeight()
+        Session.LogIn()
+        Seed("T")
+        Session.Execute("INSERT INTO 模板明细表(票据种类,票据模板名称,控件名称,M控件类型,M左边距,M顶边距,M宽度,M高度,M字体,MC1,MT1,MT2,MT3,MT4) VALUES ('支票','T','编辑框0','编辑框',10,10,200,50,'宋体,9,常规',0,'文本','0.00','居中','靠左')")
+        Dim d = Open("T")
+        d.btnsave.PerformClick()
+        Assert.Equal(50L, Session.Execute("SELECT M高度 FROM 模板明细表"))
+        d.Dispose()
+    End Sub
+
     <Fact>
     Public Sub FieldsAreCopiedPastedOrderedAndPlacedForPrint()
         Session.LogIn()
