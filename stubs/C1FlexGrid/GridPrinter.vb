@@ -78,8 +78,12 @@ Namespace C1.Win.C1FlexGrid
 
         Private Sub PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
             If _pages.Count = 0 Then BeginPrint(sender, Nothing)
-            Dim g As Graphics = e.Graphics
             Dim mb As Rectangle = e.MarginBounds
+            ' Mono's printer Graphics sets text at 100/72 of its place: the page is drawn on a bitmap that is printed.
+            Dim bmp As New Bitmap(mb.Right * 3, mb.Bottom * 3)
+            Dim g As Graphics = Graphics.FromImage(bmp)
+            g.Clear(Color.White)
+            g.ScaleTransform(3, 3)
             Dim hh As Integer = BandHeight(HeaderFont, Header), fh As Integer = BandHeight(FooterFont, Footer)
             DrawBand(g, Header, HeaderFont, New Rectangle(mb.X, mb.Y, mb.Width, hh))
             DrawBand(g, Footer, FooterFont, New Rectangle(mb.X, mb.Bottom - fh, mb.Width, fh))
@@ -107,6 +111,9 @@ Namespace C1.Win.C1FlexGrid
                 y += h
             Next
             g.Restore(state)
+            g.Dispose()
+            e.Graphics.DrawImage(bmp, 0, 0, mb.Right, mb.Bottom)
+            bmp.Dispose()
             _page += 1
             e.HasMorePages = _page < _pages.Count
             If Not e.HasMorePages Then _page = 0
