@@ -241,13 +241,21 @@ Public Class IntegrateTests
     Public Sub TheTablePrintsToThePrinter()
         Dim pdf = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Length, 0)
-        Dim header As String = Nothing
+        Dim header As String = Nothing, doc As Drawing.Printing.PrintDocument = Nothing, pc As New Drawing.Printing.PreviewPrintController()
         Open(True, Sub(f)
                        f.btnprint.PerformClick()
                        header = f.C1FlexGrid1.PrintParameters.Header
-                   End Sub, DialogResult.OK)
+                       doc = f.C1FlexGrid1.PrintParameters.PrintDocument
+                       doc.PrintController = pc
+                       f.btnprint.PerformClick()
+                   End Sub, DialogResult.OK, DialogResult.OK)
         Assert.Equal(vbTab & "票据查询-测试票", header)
         Assert.True(Ui.WaitFor(Function() Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > before, 30))
+        ' The page as printed: the title, a full-width border under each of the four rows, the footer.
+        Dim page = CType(pc.GetPreviewPageInfo()(0).Image, Drawing.Bitmap), mg = doc.DefaultPageSettings.Margins
+        Dim ink = Enumerable.Range(mg.Top, page.Height - mg.Top - mg.Bottom).Select(Function(y) Enumerable.Range(mg.Left, page.Width - mg.Left - mg.Right).Count(Function(x) page.GetPixel(x, y).GetBrightness() < 0.5)).ToArray()
+        Assert.True(ink.Take(30).Max() > 0 AndAlso ink.Skip(ink.Length - 20).Max() > 0)
+        Assert.Equal(4, ink.Count(Function(n) n > 400))
     End Sub
 
     <Fact>
