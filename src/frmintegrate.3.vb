@@ -66,7 +66,7 @@ Partial Public Class frmintegrate
                         Case "金额明细"
                             mytableColud = mytableCasd.Add(.Item("控件名称"), GetType(Double))
                         Case "间隔框"
-                            If .Item("MT1") = "金隔间隔" Then
+                            If .Item("MT1") = "金额间隔" Then
                                 mytableColud = mytableCasd.Add(.Item("控件名称"), GetType(Double))
                             Else
                                 mytableColud = mytableCasd.Add(.Item("控件名称"), GetType(String))
