@@ -39,9 +39,9 @@ Namespace C1.Win.C1FlexGrid
 
         ' Splits the scrollable rows into pages; the fixed rows repeat at the top of every page.
         Private Sub BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs)
-            Dim m As Rectangle = _doc.DefaultPageSettings.Bounds
-            Dim mg As Margins = _doc.DefaultPageSettings.Margins
-            Dim mb As New Rectangle(m.X + mg.Left, m.Y + mg.Top, m.Width - mg.Left - mg.Right, m.Height - mg.Top - mg.Bottom)
+            Dim ps As PageSettings = _doc.DefaultPageSettings, mg As Margins = ps.Margins
+            Dim m As New Size(If(ps.Landscape, ps.PaperSize.Height, ps.PaperSize.Width), If(ps.Landscape, ps.PaperSize.Width, ps.PaperSize.Height))
+            Dim mb As New Rectangle(mg.Left, mg.Top, m.Width - mg.Left - mg.Right, m.Height - mg.Top - mg.Bottom)
             Dim total As Integer = ColWidths().Sum()
             _scale = If(total > mb.Width AndAlso total > 0, CSng(mb.Width / total), 1.0F)
             Dim fixedH As Integer = 0

@@ -18,6 +18,7 @@ Public Class IntegrateTests
             "('测试票','金额','编辑框',80,24,'','自定义格式','','居中','靠左',80,80,3,3,'10|6|10',4)," &
             "('测试票','开票日期','日期',150,24,NULL,'2007年1月1日','yyyy年MM月dd日','__年__月__日','38',100,100,4,4,'2024-01-05|2024-02-10|2024-03-15',5)," &
             "('测试票','号码','编辑框',100,24,'','文本','','居中','靠左',80,80,5,5,'NO00123|NO00124|NO00125',6)," &
+            "('测试票','小写金额','间隔框',200,24,'','金额间隔','5','10','9',80,80,6,6,'1234.5|6|10',7)," &
             "('乙票','付款人','编辑框',120,24,'','文本','','居中','靠左',90,90,0,0,'张|李',1)," &
             "('乙票','合计','编辑框',80,24,'','自定义格式','','居中','靠左',70,70,1,1,'100|200',2)," &
             "('乙票','备注','编辑框',80,24,'','文本','','居中','靠左',70,70,2,2,'x|y',3)")
@@ -158,13 +159,13 @@ Public Class IntegrateTests
         Dim sums As String = Nothing
         Dim g = Open(True, Sub(f)
                                f.汇总计算ToolStripMenuItem.PerformClick()
-                               sums = Rows(f.C1FlexGrid1, 3) & ";" & Rows(f.C1FlexGrid1, 0)
+                               sums = Rows(f.C1FlexGrid1, 3) & ";" & Rows(f.C1FlexGrid1, 0) & ";" & Rows(f.C1FlexGrid1, 6)
                                f.btncancel.PerformClick()
                                f.汇总计算ToolStripMenuItem.PerformClick()
                            End Sub,
                      CType(Sub(f)
                                Dim d = CType(f, frmGroupSum)
-                               d.C1FlexGrid1(1, 2) = "计数" : d.C1FlexGrid1(4, 2) = "求和"
+                               d.C1FlexGrid1(1, 2) = "计数" : d.C1FlexGrid1(4, 2) = "求和" : d.C1FlexGrid1(7, 2) = "求和"
                                d.btnok.PerformClick()
                            End Sub, Action(Of Form)),
                      CType(Sub(f)
@@ -172,7 +173,7 @@ Public Class IntegrateTests
                                d.C1FlexGrid1(4, 1) = True : d.C1FlexGrid1(1, 2) = "计数"
                                d.btnok.PerformClick()
                            End Sub, Action(Of Form)))
-        Assert.Equal("10,6,10,26;甲,乙,丙,3", sums)
+        Assert.Equal("10,6,10,26;甲,乙,丙,3;1234.5,6,10,1250.5", sums)
         Assert.Equal("10,6", Rows(g.C1FlexGrid1, 3))
         Assert.Equal("2,1", Rows(g.C1FlexGrid1, 0))
     End Sub
@@ -251,11 +252,11 @@ Public Class IntegrateTests
                    End Sub, DialogResult.OK, DialogResult.OK)
         Assert.Equal(vbTab & "票据查询-测试票", header)
         Assert.True(Ui.WaitFor(Function() Directory.Exists(pdf) AndAlso Directory.GetFiles(pdf).Length > before, 30))
-        ' The page as printed: the title, a full-width border under each of the four rows, the footer.
+        ' The page as printed: the title, a border under each of the four rows as wide as the seven columns (570), the footer.
         Dim page = CType(pc.GetPreviewPageInfo()(0).Image, Drawing.Bitmap), mg = doc.DefaultPageSettings.Margins
         Dim ink = Enumerable.Range(mg.Top, page.Height - mg.Top - mg.Bottom).Select(Function(y) Enumerable.Range(mg.Left, page.Width - mg.Left - mg.Right).Count(Function(x) page.GetPixel(x, y).GetBrightness() < 0.5)).ToArray()
         Assert.True(ink.Take(30).Max() > 0 AndAlso ink.Skip(ink.Length - 20).Max() > 0)
-        Assert.Equal(4, ink.Count(Function(n) n > 400))
+        Assert.Equal(4, ink.Count(Function(n) n >= 569))
     End Sub
 
     <Fact>
