@@ -210,10 +210,10 @@ Partial Public Class frmintegrate
                     printdoc.DefaultPageSettings.PaperSize = printdoc.PrinterSettings.PaperSizes(i)
                 End If
             Next
-            printdoc.DefaultPageSettings.Margins.Bottom = Tprintset.Rows(0).Item("下")
-            printdoc.DefaultPageSettings.Margins.Top = Tprintset.Rows(0).Item("上")
-            printdoc.DefaultPageSettings.Margins.Right = Tprintset.Rows(0).Item("右")
-            printdoc.DefaultPageSettings.Margins.Left = Tprintset.Rows(0).Item("左")
+            printdoc.DefaultPageSettings.Margins.Bottom = Tprintset.Rows(0).Item("下") / 2.540650406504065
+            printdoc.DefaultPageSettings.Margins.Top = Tprintset.Rows(0).Item("上") / 2.540650406504065
+            printdoc.DefaultPageSettings.Margins.Right = Tprintset.Rows(0).Item("右") / 2.540650406504065
+            printdoc.DefaultPageSettings.Margins.Left = Tprintset.Rows(0).Item("左") / 2.540650406504065
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
