@@ -291,7 +291,7 @@ Public Class frmFilter
 
             ' Fills the grid from row 1 by splitting the stored value on ";" for rows and "," for
             ' cells.
-            If MyPlan((Planname.FindStringExact(Planname.Text))) <> "" Then
+            If Planname.FindStringExact(Planname.Text) <> -1 AndAlso MyPlan((Planname.FindStringExact(Planname.Text))) <> "" Then
                 Dim a, i As Int16
                 a = 1
                 For Each strItem As String In MyPlan(Planname.FindStringExact(Planname.Text)).Split(";")

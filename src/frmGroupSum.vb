@@ -207,8 +207,8 @@ Public Class frmGroupSum
 
     Private Sub Planname_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Planname.SelectedIndexChanged
         Try
-            ' Text not in the list gives index -1, which throws and is reported by the catch.
-            If MyPlan(Me.Planname.FindStringExact(Me.Planname.Text)) <> "" Then
+            ' Text not in the list (Mono raises this event when the selected preset is deleted) loads nothing.
+            If Me.Planname.FindStringExact(Me.Planname.Text) <> -1 AndAlso MyPlan(Me.Planname.FindStringExact(Me.Planname.Text)) <> "" Then
                 Dim myrow As Int16 = 1, Mycol As Int16 = 0
                 For Each StrRow As String In MyPlan(Me.Planname.FindStringExact(Me.Planname.Text)).Split(";")
                     Mycol = 0

@@ -154,6 +154,29 @@ Public Class IntegrateTests
         Assert.Equal("甲", String.Join(",", g.dv1.Cast(Of DataRowView).Select(Function(v) v(0))))
     End Sub
 
+    ' 过滤 and 汇总计算 keep named plans in 方案表: saved in one opening, loaded and deleted in the next.
+    <Fact>
+    Public Sub PlansAreSavedLoadedAndDeleted()
+        Dim loaded As New List(Of Object), kept As New List(Of Object)
+        Dim plan = Function(d As Form, grid As C1FlexGrid, r As Integer, c As Integer, v As String, owner As String, saving As Boolean)
+                       Dim name = CType(d.Controls.Find("Planname", True)(0), ComboBox)
+                       If saving Then grid(r, c) = v : name.Text = "p1" Else name.SelectedIndex = 0 : loaded.Add(grid(r, c))
+                       CType(d.Controls.Find(If(saving, "btnsave", "btndel"), True)(0), Button).PerformClick()
+                       kept.Add(Session.Execute("SELECT 方案名称 || '=' || 方案值 FROM 方案表 WHERE 所属窗体=?", owner))
+                       d.Close()
+                       Return True
+                   End Function
+        Dim filter = Function(saving As Boolean) CType(Sub(f) plan(f, CType(f, frmFilter).C1FlexGrid1, 1, 3, "124", "过滤条件", saving), Action(Of Form))
+        Dim sums = Function(saving As Boolean) CType(Sub(f) plan(f, CType(f, frmGroupSum).C1FlexGrid1, 4, 2, "求和", "汇总计算", saving), Action(Of Form))
+        Open(True, Sub(f)
+                       f.btnsql.PerformClick() : f.btnsql.PerformClick()
+                       f.汇总计算ToolStripMenuItem.PerformClick() : f.汇总计算ToolStripMenuItem.PerformClick()
+                   End Sub, filter(True), filter(False), DialogResult.OK, sums(True), sums(False), DialogResult.OK)
+        Assert.Equal({"124", "求和"}, loaded)
+        Assert.Equal({"p1=,,,124", "=", "p1=收款人,False,;单价,False,;数量,False,;金额,False,求和;开票日期,False,;号码,False,;小写金额,False,", "="}, kept)
+        Assert.DoesNotContain("Index was outside the bounds of the array.", Ui.Messages)
+    End Sub
+
     <Fact>
     Public Sub TotalsAndCountsWithAndWithoutAGroup()
         Dim sums As String = Nothing
