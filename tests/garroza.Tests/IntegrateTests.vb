@@ -262,6 +262,15 @@ Public Class IntegrateTests
     End Sub
 
     <Fact>
+    Public Sub PageSetupKeepsTheMargins()
+        Open(True, Sub(f)
+                       f.页面设置ToolStripMenuItem.PerformClick()
+                       f.页面设置ToolStripMenuItem.PerformClick()
+                   End Sub, DialogResult.OK, DialogResult.OK)
+        Assert.Equal("254,254,A4", Session.Execute("SELECT CAST(ROUND(左) AS INT) || ',' || CAST(ROUND(下) AS INT) || ',' || 纸张 FROM 打印机设置表"))
+    End Sub
+
+    <Fact>
     Public Sub TheTablePrintsToThePrinter()
         Dim pdf = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
         Dim before = If(Directory.Exists(pdf), Directory.GetFiles(pdf).Length, 0)
