@@ -92,6 +92,8 @@ Namespace C1.Win.C1PrintPreview
             If Not printing AndAlso e.PrintAction <> PrintAction.PrintToPrinter Then
                 pages = counting
                 If IsHandleCreated Then BeginInvoke(New MethodInvoker(AddressOf ShowPage)) Else ShowPage()
+                ' Mono's preview leaves its PreviewPrintController on the document; the caller's Print() must reach the printer.
+                If IsHandleCreated Then BeginInvoke(New MethodInvoker(Sub() doc.PrintController = New StandardPrintController))
             End If
         End Sub
 
