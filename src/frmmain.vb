@@ -403,9 +403,8 @@ Public Class frmmain
         End Try
     End Sub
     ''' <summary>
-    ''' This loads thumbnails lazily for rows revealed below myflexrow. It relies on rcount
-    ''' equalling 4 × (OldRange.BottomRow + 1), i.e. every row up to the old bottom already has its
-    ''' images. Scrolling up does nothing because the bottom row only grows.
+    ''' This loads thumbnails lazily for rows revealed below myflexrow, from the row after it on,
+    ''' where rcount continues. Scrolling up does nothing because the bottom row only grows.
     ''' </summary>
     Private Sub Myflex_BeforeScroll(ByVal sender As System.Object, ByVal e As C1.Win.C1FlexGrid.RangeEventArgs) Handles Myflex.BeforeScroll
         Dim j As Short
@@ -413,7 +412,7 @@ Public Class frmmain
         Try
 
             If e.NewRange.BottomRow > Me.myflexrow And Me.rcount <= Me.MyDataView.Count - 1 Then
-                For myindex = e.OldRange.BottomRow + 1 To e.NewRange.BottomRow
+                For myindex = Me.myflexrow + 1 To e.NewRange.BottomRow
                     For j = 0 To 3
                         If IsDBNull(Me.MyDataView(Me.rcount)("是否缩略")) Then
                             If File.Exists(Me.MyDataView(Me.rcount)("背景图片")) Then

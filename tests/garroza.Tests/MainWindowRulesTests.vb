@@ -5,6 +5,17 @@ Imports garroza.My
 
 ' The rules and error paths the main window's jobs rest on.
 Public Class MainWindowRulesTests
+    Implements IDisposable
+
+    Shared Sub New()
+        MainWindowTests.KeyClientBesideTheProgram()
+    End Sub
+
+    ' The start form and the main window are default instances: each test gets fresh ones.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.frmmain.Dispose()
+        MyProject.Forms.frmlogin.Dispose()
+    End Sub
     ' A zip whose entries are the given names, each holding its own name.
     Friend Shared Sub Zip(file As String, ParamArray names As String())
         Dim asm = Reflection.Assembly.Load("System.IO.Compression, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")
@@ -68,7 +79,6 @@ Public Class MainWindowRulesTests
         g.ScrollPosition = New Point(0, -10000)
         Assert.Equal(4, g.BottomRow)
         Assert.Equal({12 * 13, 12 * 14, 12 * 17, 12 * 18}, {g.GetCellImage(3, 0).Height, g.GetCellImage(3, 1).Height, g.GetCellImage(4, 0).Height, g.GetCellImage(4, 1).Height})
-        main.Dispose()
     End Sub
 
     ' An entry whose path leaves the restore folder is refused, in a one-entry and in a full backup.
@@ -84,7 +94,6 @@ Public Class MainWindowRulesTests
         Assert.Equal("备份文件中的条目路径无效：../evil.AIS", Ui.Messages(0))
         Assert.Equal("备份文件中的条目路径无效：../../evil.jpg", Ui.Messages.Last())
         Assert.False(File.Exists("bak/evil.AIS") OrElse File.Exists("bak/in/evil.jpg") OrElse File.Exists("bak/evil.jpg"))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -94,6 +103,5 @@ Public Class MainWindowRulesTests
         Ui.Answer(Path.GetFullPath("old.AIS"))
         main.升级旧账套ToolStripMenuItem1.PerformClick()
         Assert.Equal({"系统只能升级6.6账套,其他账套升级请联系软件开发商！"}, Ui.Messages.ToArray())
-        main.Dispose()
     End Sub
 End Class

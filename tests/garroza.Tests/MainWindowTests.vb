@@ -5,6 +5,17 @@ Imports garroza.My
 
 ' The main window's jobs (issue 9), each through the program's own menu items, buttons and events.
 Public Class MainWindowTests
+    Implements IDisposable
+
+    Shared Sub New()
+        KeyClientBesideTheProgram()
+    End Sub
+
+    ' The start form and the main window are default instances: each test gets fresh ones.
+    Public Sub Dispose() Implements IDisposable.Dispose
+        MyProject.Forms.frmmain.Dispose()
+        MyProject.Forms.frmlogin.Dispose()
+    End Sub
     ' Templates of one kind, named kind+01.., with a background picture 100 wide and 10*i high.
     Friend Shared Sub Seed(kind As String, count As Integer)
         For i = 1 To count
@@ -14,6 +25,13 @@ Public Class MainWindowTests
             End Using
             Session.Execute("INSERT INTO 票据模板表(票据种类, 票据模板名称, 背景图片) VALUES (?, ?, ?)", kind, kind & i.ToString("00"), pic)
         Next
+    End Sub
+
+    ' The test runner shadow-copies the program, away from the key client stand-in built beside it.
+    Friend Shared Sub KeyClientBesideTheProgram()
+        Dim dir = Path.GetDirectoryName(GetType(frmmain).Assembly.Location)
+        Dim so = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "libClientKeyDll.so")
+        If Not File.Exists(Path.Combine(dir, "libClientKeyDll.so")) Then File.Copy(so, Path.Combine(dir, "libClientKeyDll.so"))
     End Sub
 
     Friend Shared Sub Raise(c As Control, method As String, e As EventArgs)
@@ -48,8 +66,7 @@ Public Class MainWindowTests
         main.Myflex.ScrollPosition = New Point(0, -10000)
         Assert.Equal(12 * 14, main.Myflex.GetCellImage(3, 1).Height)
         main.Myselitem.Select(1, 0)
-        Assert.Equal({"银行票据01", "银行票据02", ""}, {main.Myflex(0, 0), main.Myflex(0, 1), main.Myflex(0, 2)})
-        main.Dispose()
+        Assert.Equal({"银行票据01", "银行票据02", Nothing}, {main.Myflex(0, 0), main.Myflex(0, 1), main.Myflex(0, 2)})
     End Sub
 
     <Fact>
@@ -63,7 +80,6 @@ Public Class MainWindowTests
         main.TxtFind.Text = "zz"
         main.btnfind.PerformClick()
         Assert.Equal({"共有4例模板符合条件！", "搜索不到符合条件的模板！是否登录网站搜索？"}, Ui.Messages.ToArray())
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -74,14 +90,13 @@ Public Class MainWindowTests
         main.Myflex.Select(0, 1)
         main.创建快捷方式ToolStripMenuItem.PerformClick()
         main.创建快捷方式ToolStripMenuItem.PerformClick()
-        Assert.Equal(1, CInt(Session.Execute("SELECT 快捷方式 FROM 票据模板表 WHERE 票据模板名称='支票02'")))
+        Assert.True(CBool(Session.Execute("SELECT 快捷方式 FROM 票据模板表 WHERE 票据模板名称='支票02'")))
         main.TabControl1.SelectedIndex = 0
-        Assert.Equal({"支票02", ""}, {main.Myflex(0, 0), main.Myflex(0, 1)})
+        Assert.Equal({"支票02", Nothing}, {main.Myflex(0, 0), main.Myflex(0, 1)})
         main.Myflex.Select(0, 0)
         main.创建快捷方式ToolStripMenuItem.PerformClick()
         Assert.Equal(0, CInt(Session.Execute("SELECT COUNT(*) FROM 票据模板表 WHERE 快捷方式<>0")))
         Assert.Equal({"创建快捷方式成功！", "‘支票02’快捷方式已存在！", "删除快捷方式成功！"}, Ui.Messages.ToArray())
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -97,7 +112,6 @@ Public Class MainWindowTests
         main.Myflex.Select(0, 1)
         Raise(main.Myflex, "OnDoubleClick", EventArgs.Empty)
         Assert.Equal("frmnote:支票02", shown)
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -114,7 +128,6 @@ Public Class MainWindowTests
         Reload(main)
         Raise(main.Myselitem, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Assert.Equal("用户‘系统管理员’没有票据设计权限,请联系系统管理员进行授权！", Ui.Messages.Last())
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -126,7 +139,6 @@ Public Class MainWindowTests
         main.新建账套ToolStripMenuItem.PerformClick()
         Assert.Equal({"新建账套成功！"}, Ui.Messages.ToArray())
         Assert.Equal(File.ReadAllBytes("garroza.AIS"), File.ReadAllBytes(target))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -151,7 +163,6 @@ Public Class MainWindowTests
         Assert.Equal({"用户名或密码错误！"}, Ui.Messages.ToArray())
         Assert.Equal(other, main.mycon.DataSource)
         Assert.Equal("另一账套", main.Myflex(0, 0))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -168,7 +179,6 @@ Public Class MainWindowTests
         Assert.Equal({"账套备份成功！", "账套备份成功！"}, Ui.Messages.ToArray())
         Assert.Equal({"garroza.AIS"}, MainWindowRulesTests.Entries("one.AIB"))
         Assert.Equal({"EPSON630K(横向).jpg", "EPSON670K+(横向).jpg", "garroza.AIS"}, MainWindowRulesTests.Entries("full.AIB").OrderBy(Function(n) n, StringComparer.Ordinal))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -184,7 +194,6 @@ Public Class MainWindowTests
         Assert.Equal("b.AIS", File.ReadAllText("bak/full/b.AIS"))
         Assert.Equal("p.jpg", File.ReadAllText("bak/full/背景图片/p.jpg"))
         Assert.Equal("账套恢复至新建文件夹‘" & Path.GetFullPath("bak/full") & "’成功！", Ui.Messages.Last())
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -196,7 +205,6 @@ Public Class MainWindowTests
         Assert.Equal({"账套整理成功！"}, Ui.Messages.ToArray())
         Assert.False(File.Exists("temp.ais"))
         Assert.Equal("支票02", Session.Execute("SELECT 票据模板名称 FROM 票据模板表"))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -212,7 +220,6 @@ Public Class MainWindowTests
         Assert.Equal("张三|", Session.Execute("SELECT group_concat(用户名称 || '|' || 用户密码) FROM 系统登录表"))
         Assert.Equal("日期|2007年1月1日|20|甲|A|B", Session.Execute("SELECT M控件类型 || '|' || MT1 || '|' || MT4 || '|' || 查询表数据 || '|' || 套打表数据 FROM 模板明细表"))
         Assert.Equal("T::银行,F:户名:张|李", Session.Execute("SELECT group_concat(属性 || ':' || 列名 || ':' || 数值) FROM 资料表"))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -252,7 +259,6 @@ Public Class MainWindowTests
         Assert.Equal({"新密码与确认密码不符！", "新增用户成功！", "用户'li'已经存在！", "用户名不能为空！", "新增用户成功！", "修改用户成功！", "权限设置成功！", "确定删除'wang'吗？"}, Ui.Messages.ToArray())
         Assert.Equal({"系统管理员", "zhao"}, nodes)
         Assert.Equal("系统管理员:1,zhao:1", Session.Execute("SELECT group_concat(用户名称 || ':' || 票据设计) FROM 系统登录表"))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -271,7 +277,6 @@ Public Class MainWindowTests
         main.Myselitem.Select(5, 0)
         Raise(main.Myselitem, "OnMouseClick", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
         Assert.Equal("用户‘zhao’没有票据设计权限,请联系系统管理员进行授权！", Ui.Messages.Last())
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -285,7 +290,6 @@ Public Class MainWindowTests
         main.修改密码ToolStripMenuItem.PerformClick()
         Assert.Equal({"旧密码错误！", "修改密码成功！"}, Ui.Messages.ToArray())
         Assert.Equal("n1", Session.Execute("SELECT 用户密码 FROM 系统登录表 WHERE 用户名称='系统管理员'"))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -306,7 +310,6 @@ Public Class MainWindowTests
         Assert.True(listed)
         Assert.Equal("12.5|8.0", Session.Execute("SELECT 顶边距 || '|' || 左边距 FROM 打印校准表 WHERE 打印机名称=?", printer))
         Assert.True(Ui.WaitFor(Function() Directory.Exists(pdfs) AndAlso Directory.GetFiles(pdfs).Length > before, 30))
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -328,8 +331,7 @@ Public Class MainWindowTests
                                     End Sub))
         main.网络设置ToolStripMenuItem.PerformClick()
         Assert.Equal("c;127.0.0.1", File.ReadAllLines(settings)(0))
-        Assert.Equal({"检测服务端IP成功！", "不能连接服务器程序，错误码为：-1"}, Ui.Messages.Skip(Ui.Messages.Count - 2))
-        main.Dispose()
+        Assert.Equal({"检测服务端IP成功！", "不能连接服务器程序，错误码为：-1"}, Ui.Messages.Skip(Ui.Messages.Count - 2).ToArray())
     End Sub
 
     <Fact>
@@ -348,7 +350,6 @@ Public Class MainWindowTests
         Dim items = main.MenuStrip1.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripItem))
         Assert.False(items.Single(Function(i) i.Name = "显示用户编号ToolStripMenuItem1").Available)
         Assert.False(items.Single(Function(i) i.Name = "激活加密狗ToolStripMenuItem1").Available)
-        main.Dispose()
     End Sub
 
     <Fact>
@@ -358,6 +359,5 @@ Public Class MainWindowTests
         main.Close()
         Assert.Equal({"是否确认退出garroza？", "是否确认退出garroza？"}, Ui.Messages.ToArray())
         Assert.True(main.Visible)
-        main.Dispose()
     End Sub
 End Class
