@@ -5,15 +5,7 @@ Imports garroza.My
 
 ' The template manager (frmmbxz → frmCreatTemp → frmNewTemp/frmCopyTemp) and the designer (frmnotesetup).
 Public Class DesignerTests
-    Implements IDisposable
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-
-    ' Windows a test leaves open don't outlive it.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        For Each f In Application.OpenForms.Cast(Of Form).ToArray()
-            f.Dispose()
-        Next
-    End Sub
 
     ' A 支票 template on a 400×200 picture in 背景图片, 200×100 mm, landscape.
     Private Shared Sub Seed(name As String)

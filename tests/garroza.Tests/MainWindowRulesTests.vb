@@ -5,17 +5,6 @@ Imports garroza.My
 
 ' The rules and error paths the main window's jobs rest on.
 Public Class MainWindowRulesTests
-    Implements IDisposable
-
-    Shared Sub New()
-        MainWindowTests.KeyClientBesideTheProgram()
-    End Sub
-
-    ' The start form and the main window are default instances: each test gets fresh ones.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        MyProject.Forms.frmmain.Dispose()
-        MyProject.Forms.frmlogin.Dispose()
-    End Sub
     ' A zip whose entries are the given names, each holding its own name.
     Friend Shared Sub Zip(file As String, ParamArray names As String())
         Dim asm = Reflection.Assembly.Load("System.IO.Compression, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b77a5c561934e089")

@@ -5,17 +5,6 @@ Imports garroza.My
 
 ' The main window's jobs (issue 9), each through the program's own menu items, buttons and events.
 Public Class MainWindowTests
-    Implements IDisposable
-
-    Shared Sub New()
-        KeyClientBesideTheProgram()
-    End Sub
-
-    ' The start form and the main window are default instances: each test gets fresh ones.
-    Public Sub Dispose() Implements IDisposable.Dispose
-        MyProject.Forms.frmmain.Dispose()
-        MyProject.Forms.frmlogin.Dispose()
-    End Sub
     ' Templates of one kind, named kind+01.., with a background picture 100 wide and 10*i high.
     Friend Shared Sub Seed(kind As String, count As Integer)
         For i = 1 To count
@@ -25,13 +14,6 @@ Public Class MainWindowTests
             End Using
             Session.Execute("INSERT INTO 票据模板表(票据种类, 票据模板名称, 背景图片) VALUES (?, ?, ?)", kind, kind & i.ToString("00"), pic)
         Next
-    End Sub
-
-    ' The test runner shadow-copies the program, away from the key client stand-in built beside it.
-    Friend Shared Sub KeyClientBesideTheProgram()
-        Dim dir = Path.GetDirectoryName(GetType(frmmain).Assembly.Location)
-        Dim so = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "libClientKeyDll.so")
-        If Not File.Exists(Path.Combine(dir, "libClientKeyDll.so")) Then File.Copy(so, Path.Combine(dir, "libClientKeyDll.so"))
     End Sub
 
     Friend Shared Sub Raise(c As Control, method As String, e As EventArgs)

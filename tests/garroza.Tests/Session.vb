@@ -1,10 +1,14 @@
+Imports System.Linq
 Imports garroza.My
 
 ' Test helper: the program's start on a fresh ledger, as a user does it, and SQL on that ledger.
 Public Class Session
-    ' Makes a ledger, shows a new start form (frmlogin) and presses 确定 with the seeded user. A
-    ' calibration row for the default printer skips the first-run print calibration.
+    ' Closes what an earlier test left open, makes a ledger, shows a new start form (frmlogin) and presses
+    ' 确定 with the seeded user. A calibration row for the default printer skips the first-run print calibration.
     Public Shared Function Start(password As String, calibrated As Boolean, ParamArray replies As Object()) As frmlogin
+        For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            f.Dispose()
+        Next
         MyProject.Forms.frmmain = Nothing
         MyProject.Forms.frmlogin = Nothing
         Ledger.Make()
