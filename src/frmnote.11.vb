@@ -51,11 +51,11 @@ Partial Public Class frmnote
                     Case "下拉框"
                         MyCombo = Me.BackPanel.Controls(y)
                         Tmbmx.Rows(y).Item("查询表数据") += t + MyCombo.C1Combo1.Text
-                        ' When MC4 is set, the selected number and its trailing ';' are removed
+                        ' When MC4 is set, the selected number and its ';' are removed
                         ' from the 票据号码 list of the first template row. This stops the same number
                         ' being offered again. fillno then refreshes the list.
                         If Tmbmx.Rows(y).Item("MC4") = True Then
-                            Tpjmb.Rows(0).Item("票据号码") = CStr(Tpjmb.Rows(0).Item("票据号码")).Replace(MyCombo.C1Combo1.Text + ";", "")
+                            Tpjmb.Rows(0).Item("票据号码") = (";" & CStr(Tpjmb.Rows(0).Item("票据号码")) & ";").Replace(";" & MyCombo.C1Combo1.Text & ";", ";").Trim(";"c)
                             fillno()
                         End If
                     Case "条形码"
