@@ -60,6 +60,8 @@ Partial Public Class frmnote
                         Case "条形码"
                             Dim barcodeCtrl As Mybarcode = CType(BackPanel.Controls(i), Mybarcode)
                             tmpstr += barcodeCtrl.Value & "|"
+                        Case "图片"
+                            tmpstr += "|"
                     End Select
                 Next
                 ' Drops the trailing separator, e.g. "a|b|" becomes "a|b". If no field was

@@ -846,6 +846,7 @@ Namespace C1.Win.C1FlexGrid
             RaiseEvent BeforeMouseDown(Me, bm)
             If Not bm.Cancel AndAlso e.Button = MouseButtons.Left Then
                 Dim h As Point = HitTest(e.X, e.Y)
+                If h.X >= 0 AndAlso h.Y < 0 AndAlso AllowAddNew AndAlso View Is Nothing AndAlso Rows.Count >= Rows.Fixed Then Rows.Count += 1 : h = HitTest(e.X, e.Y) ' the new row below the last
                 Dim rc As Integer = ResizeColAt(e.X, e.Y)
                 If rc >= 0 Then
                     _resizeCol = rc : _resizeX = e.X : _resizeW = Cols.Extent(rc)
