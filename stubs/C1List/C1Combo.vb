@@ -182,6 +182,7 @@ Namespace C1.Win.C1List
             End Get
             Set(ByVal v As String)
                 If editor Is Nothing Then MyBase.Text = v Else editor.Text = v
+                If editor IsNot Nothing AndAlso FindStringExact(v) >= 0 Then mSel = FindStringExact(v) ' a text of the list selects its row
             End Set
         End Property
 
