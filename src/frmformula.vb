@@ -195,7 +195,7 @@ Public Class frmformula
             SaveFileDialog1.FileName = "模板公式-" & Me.Text.Substring(6, Len(Me.Text) - 6)
             SaveFileDialog1.RestoreDirectory = True
             If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.OK And SaveFileDialog1.FileName.Length > 0 Then
-                RichTextBox1.SaveFile(SaveFileDialog1.FileName, RichTextBoxStreamType.PlainText)
+                IO.File.WriteAllText(SaveFileDialog1.FileName, RichTextBox1.Text, System.Text.Encoding.Default) ' SaveFile(PlainText) writes "?" for Chinese under Mono
                 MsgBox("导出公式成功！", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
@@ -259,10 +259,10 @@ Public Class frmformula
             Me.Validate()
             DS1.Tables("票据模板表").EndInit()
             MyCommand1.Update(DS1.Tables("票据模板表"))
-            Me.DialogResult = Windows.Forms.DialogResult.OK
             ' The dirty flag is cleared only after Update succeeds, so a failed save still prompts
-            ' on close.
+            ' on close; and before DialogResult, whose setter raises FormClosing under Mono.
             haschange = False
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
