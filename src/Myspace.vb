@@ -381,7 +381,7 @@ Public Class Myspace
                 Me.Text = ""
                 If Not Value = "" Then
                     ' Left-aligned, one character per digit cell, padded with spaces.
-                    Dim strvalue As String = Value.PadRight(Me.Cols.Count / 2, " ")
+                    Dim strvalue As String = Value.PadRight((Me.Cols.Count + 1) / 2, " ")
                     For i As Short = 0 To Me.Cols.Count - 1 Step 2
                         Me.Text += strvalue.Substring(i / 2, 1)
                         Me.Item(0, i) = strvalue.Substring(i / 2, 1)

@@ -49,4 +49,14 @@ Public Class FieldRulesTests
         s.Value = "123.45"
         Assert.Equal("××壹贰叁肆伍", s.Text)
     End Sub
+
+    <Theory>
+    <InlineData(5, "123", "123  ")>
+    <InlineData(6, "123", "123   ")>
+    <InlineData(7, "1234567", "1234567")>
+    Public Sub CodesOneCharacterPerCell(cells As Short, v As String, shown As String)
+        Dim s As New Myspace With {.digit = cells, .Spacestyle = "编码"}
+        s.Value = v
+        Assert.Equal(shown, s.Text)
+    End Sub
 End Class
