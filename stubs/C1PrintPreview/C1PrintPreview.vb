@@ -23,7 +23,7 @@ Namespace C1.Win.C1PrintPreview
         Private ReadOnly lblPage As New ToolStripLabel
         Private WithEvents doc As PrintDocument
         Private pages, counting As Integer
-        Private printing As Boolean
+        Private printing, previewing As Boolean
 
         Public Sub New()
             ppc.Dock = DockStyle.Fill
@@ -82,6 +82,16 @@ Namespace C1.Win.C1PrintPreview
         ' The pages are counted while the preview renders them.
         Private Sub doc_BeginPrint(ByVal sender As Object, ByVal e As PrintEventArgs) Handles doc.BeginPrint
             counting = 0
+            previewing = Not printing AndAlso e.PrintAction <> PrintAction.PrintToPrinter
+        End Sub
+
+        ' Mono's preview draws every page on a bitmap of the paper as given, portrait: a landscape page gets the paper turned.
+        Private Sub doc_QueryPageSettings(ByVal sender As Object, ByVal e As QueryPageSettingsEventArgs) Handles doc.QueryPageSettings
+            If Not previewing OrElse Not e.PageSettings.Landscape Then Return
+            Dim ps = CType(e.PageSettings.Clone(), PageSettings), sz = ps.PaperSize
+            ps.PaperSize = New PaperSize(sz.PaperName, sz.Height, sz.Width)
+            ps.Landscape = False
+            e.PageSettings = ps
         End Sub
 
         Private Sub doc_PrintPage(ByVal sender As Object, ByVal e As PrintPageEventArgs) Handles doc.PrintPage
