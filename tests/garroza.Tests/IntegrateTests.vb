@@ -291,6 +291,22 @@ Public Class IntegrateTests
         Assert.Equal(4, ink.Count(Function(n) n >= 569))
     End Sub
 
+    ' On a landscape page (横向 saved by 页面设置) the preview renders a landscape sheet, as the printer gets it.
+    <Fact>
+    Public Sub TheLandscapePreviewIsALandscapeSheet()
+        Dim pages As New List(Of Drawing.Rectangle)
+        Session.LogIn() : Seed()
+        Session.Execute("UPDATE 打印机设置表 SET 横向=1")
+        OpenAgain(False, True, Sub(f)
+                                   AddHandler f.C1FlexGrid1.PrintParameters.PrintDocument.PrintPage, Sub(s, e) pages.Add(e.PageBounds)
+                                   f.btnpreview.PerformClick()
+                               End Sub, CType(Sub(p)
+                                                  Ui.WaitFor(Function() pages.Count > 0)
+                                                  p.Close()
+                                              End Sub, Action(Of Form)))
+        Assert.True(pages(0).Width > pages(0).Height, pages(0).ToString())
+    End Sub
+
     <Fact>
     Public Sub TheCalculatorIsStartedOrItsAbsenceSaid()
         Open(True, Sub(f) f.计算器ToolStripMenuItem.PerformClick())
