@@ -204,7 +204,7 @@ Partial Public Class frmintegrate
                                 For Each str As String In dv(0).Item("查询表数据").Split("|")
                                     myrow = mytable.NewRow
                                     myrow(0) = dv(0).Item("票据模板名称")
-                                    myrow(1) = str
+                                    If str <> "" Then myrow(1) = str
 
                                     mytable.Rows.Add(myrow)
                                 Next
@@ -215,7 +215,7 @@ Partial Public Class frmintegrate
                                 dv.RowFilter = "控件名称='" & Mcell & "'" & "and 票据模板名称='" & titlestr1 & "'"
                                 Minrow = mytable.Rows.Count - dv(0).Item("查询表数据").Split("|").Length
                                 For Each str As String In dv(0).Item("查询表数据").Split("|")
-                                    mytable.Rows(Minrow).Item(colindex) = str
+                                    If str <> "" Then mytable.Rows(Minrow).Item(colindex) = str
                                     Minrow = Minrow + 1
                                 Next
                             End If
@@ -237,7 +237,7 @@ Partial Public Class frmintegrate
                                 For Each str As String In dv(0).Item("查询表数据").Split("|")
                                     myrow = mytable.NewRow
                                     myrow(0) = dv(0).Item("票据模板名称")
-                                    myrow(1) = str
+                                    If str <> "" Then myrow(1) = str
 
                                     mytable.Rows.Add(myrow)
                                 Next
@@ -246,7 +246,7 @@ Partial Public Class frmintegrate
                                 dv.RowFilter = "控件名称='" & Mcell & "'" & "and 票据模板名称='" & titlestr1 & "'"
                                 Minrow = mytable.Rows.Count - dv(0).Item("查询表数据").Split("|").Length
                                 For Each str As String In dv(0).Item("查询表数据").Split("|")
-                                    mytable.Rows(Minrow).Item(frame) = str
+                                    If str <> "" Then mytable.Rows(Minrow).Item(frame) = str
                                     Minrow = Minrow + 1
                                 Next
 

@@ -227,7 +227,9 @@ Public Class IntegrateTests
     <Fact>
     Public Sub AJointQueryPlanShowsBillsOfTwoTemplates()
         Dim menu As String = Nothing
-        Dim g = Open(True, Sub(f)
+        Session.LogIn() : Seed()
+        Session.Execute("UPDATE 模板明细表 SET 查询表数据='|200' WHERE 控件名称='合计'")
+        Dim g = OpenAgain(False, True, Sub(f)
                                f.设置联查方案ToolStripMenuItem.PerformClick()
                                menu = f.多票联查ToolStripMenuItem.DropDownItems(2).Text
                                f.多票联查ToolStripMenuItem.DropDownItems(2).PerformClick()
@@ -244,7 +246,7 @@ Public Class IntegrateTests
                            End Sub, Action(Of Form)))
         Assert.Equal("对照", menu)
         Assert.Equal("甲,乙,丙,张,李", Rows(g.C1FlexGrid1, 1))
-        Assert.Equal("10,6,10,100,200", Rows(g.C1FlexGrid1, 2))
+        Assert.Equal("10,6,10,,200", Rows(g.C1FlexGrid1, 2))
         Assert.Equal("NO00123,NO00124,NO00125,x,y", Rows(g.C1FlexGrid1, 3))
     End Sub
 
