@@ -29,13 +29,14 @@ Public Class BillFormTests
         "('测试票据','说明','标签',40,300,200,24,'测试',0,0,0,0,0,'文本','','居中','靠左','','','','','',10,75,50,6,0,19,19,19);" & vbLf
 
     ' Seeds the template, puts its name in the main window's grid cell and double-clicks it; act runs on the open bill.
-    Private Shared Sub OpenBill(act As Action(Of frmnote), ParamArray replies As Object())
+    Private Shared Sub OpenBill(act As Action(Of frmnote), Optional prep As String = Nothing, Optional replies As Object() = Nothing)
         Dim main = Session.LogIn()
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "背景图片", "EPSON630K(横向).jpg"), "bg.jpg")
         For Each q In Seed.Split(New String() {";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Session.Execute(q)
         Next
         Session.Execute("UPDATE 票据模板表 SET 背景图片=?", IO.Path.GetFullPath("bg.jpg"))
+        If prep IsNot Nothing Then Session.Execute(prep)
         Dim replyList As New List(Of Object)
         replyList.Add(CType(Sub(f As Form)
                                 Try
@@ -44,7 +45,7 @@ Public Class BillFormTests
                                     f.Close()
                                 End Try
                             End Sub, Action(Of Form)))
-        replyList.AddRange(replies)
+        If replies IsNot Nothing Then replyList.AddRange(replies)
         Ui.Answer(replyList.ToArray())
         main.Myflex(main.Myflex.RowSel, main.Myflex.ColSel) = "测试票据"
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.Myflex, {EventArgs.Empty})
@@ -54,6 +55,19 @@ Public Class BillFormTests
     Private Shared Function Field(f As frmnote, name As String) As Control
         Return f.BackPanel.Controls(name)
     End Function
+
+    ' Raises a control's own event as Windows does (OnMouseDown, OnGotFocus ...).
+    Private Shared Sub Fire(c As Control, name As String, Optional e As EventArgs = Nothing)
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
+    End Sub
+    Private Shared Sub Click(c As Control)
+        Fire(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)) : Fire(c, "OnClick")
+    End Sub
+
+    ' Types into an edit box as a user does: it gets the focus, takes the text and loses the focus.
+    Private Shared Sub Type(f As frmnote, name As String, text As String)
+        Fire(Field(f, name), "OnGotFocus") : Field(f, name).Text = text : Fire(Field(f, name), "OnLostFocus")
+    End Sub
 
     <Fact>
     Public Sub TheBillOpensWithEveryFieldAtItsPlace()
@@ -69,5 +83,28 @@ Public Class BillFormTests
         Assert.Equal("测试", text)
         Assert.NotNull(bg)
         Assert.Equal(New Point(40, 60), loc)
+    End Sub
+
+    <Fact>
+    Public Sub EnteredDataFillsFormulasLookupsAndGroupsAndTheQuotaMarksTheAmount()
+        Dim got As New Dictionary(Of String, Object)
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2.5") : Type(f, "数量", "4") : Type(f, "运费", "1")
+                     Dim payee = CType(Field(f, "收款人"), Mycombo).C1Combo1
+                     Click(payee) : payee.Text = "乙" : payee.OpenCombo() : payee.CloseCombo() : Fire(payee, "OnLostFocus")
+                     Click(Field(f, "现金")) : got("现金") = CType(Field(f, "现金"), Mycheckbox).Checked
+                     Click(Field(f, "转账"))
+                     For Each n In {"金额", "合计", "大写", "大写间隔", "收款人", "账号", "现金", "转账"}
+                         got(n & "'") = Field(f, n).Text
+                     Next
+                     got("明细") = CType(Field(f, "金额明细"), Mymoney).value
+                     f.Cmbquota.SelectedIndex = 3
+                     got("限额") = Field(f, "金额明细").Text
+                 End Sub)
+        Assert.Equal({"10.00", "11.00", "人民币壹拾壹元整", "×××壹壹零零", "乙公司", "222", " ", "√"}, {"金额'", "合计'", "大写'", "大写间隔'", "收款人'", "账号'", "现金'", "转账'"}.Select(Function(k) got(k)))
+        Assert.Equal(True, got("现金"))
+        Assert.Equal("11.00", got("明细"))
+        Assert.Equal("  ￥        ", got("限额"))
+        Assert.Empty(Ui.Messages)
     End Sub
 End Class
