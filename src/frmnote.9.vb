@@ -15,7 +15,11 @@ Partial Public Class frmnote
 #End Region
 
 #Region " 打印文档 "
-    Private Sub PrintDocument_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintDocument_PrintPage(ByVal sender As System.Object, ByVal pe As System.Drawing.Printing.PrintPageEventArgs)
+        ' Mono's printer Graphics sets text at 100/72 of its place: the page is drawn in hundredths of an inch on a bitmap of 312.5 dots an inch (its fonts at 96) that is printed.
+        Dim page As New Bitmap(CInt(pe.PageBounds.Width * 3.125), CInt(pe.PageBounds.Height * 3.125))
+        Dim e As New System.Drawing.Printing.PrintPageEventArgs(Graphics.FromImage(page), pe.MarginBounds, pe.PageBounds, pe.PageSettings)
+        e.Graphics.ScaleTransform(3.125F, 3.125F)
         Try
             If batchcount > 0 Then
                 For i As Int16 = 0 To BackPanel.Controls.Count - 1
@@ -281,7 +285,10 @@ Partial Public Class frmnote
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-
+        e.Graphics.Dispose()
+        pe.Graphics.DrawImage(page, 0, 0, pe.PageBounds.Width, pe.PageBounds.Height)
+        pe.HasMorePages = e.HasMorePages
+        page.Dispose()
     End Sub
 #End Region
 

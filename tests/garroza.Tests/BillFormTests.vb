@@ -32,6 +32,7 @@ Public Class BillFormTests
     Private Shared Sub OpenBill(act As Action(Of frmnote), Optional prep As String = Nothing, Optional replies As Object() = Nothing)
         Dim main = Session.LogIn()
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "背景图片", "EPSON630K(横向).jpg"), "bg.jpg")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "背景图片", "EPSON670K+(横向).jpg"), "seal.png")
         For Each q In Seed.Split(New String() {";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Session.Execute(q)
         Next
@@ -106,5 +107,37 @@ Public Class BillFormTests
         Assert.Equal("11.00", got("明细"))
         Assert.Equal("  ￥        ", got("限额"))
         Assert.Empty(Ui.Messages)
+    End Sub
+
+    Private Shared ReadOnly PdfFolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+    Private Shared Function Pdfs() As String()
+        Return If(IO.Directory.Exists(PdfFolder), IO.Directory.GetFiles(PdfFolder, "*.pdf"), New String() {})
+    End Function
+
+    <Fact>
+    Public Sub PreviewAndPrintGoToThePrinterAtThePageSize()
+        Dim before = Pdfs()
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2.5") : Type(f, "数量", "4")
+                     Ui.Answer(DialogResult.OK, DialogResult.OK) ' the preview's print button, the print dialog
+                     f.btnPreview.PerformClick()
+                     Ui.Answer(DialogResult.OK)
+                     f.btnPrint.PerformClick()
+                 End Sub)
+        Dim made = Function() Pdfs().Except(before).Select(Function(p) IO.File.ReadAllText(p, System.Text.Encoding.ASCII)).ToArray()
+        Assert.True(Ui.WaitFor(Function() made().Count(Function(t) t.TrimEnd().EndsWith("%%EOF")) = 2, 30))
+        Assert.All(made(), Sub(t) Assert.Contains("/MediaBox [0 0 566 283]", t)) ' 200 × 100 mm
+        Assert.Equal({"此版本已过期！请登录www.vendor.example下载最新版本。", "此版本已过期！请登录www.vendor.example下载最新版本。"}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub APrinterWithoutACalibrationRowIsRefused()
+        OpenBill(Sub(f)
+                     Ui.Answer(DialogResult.OK, DialogResult.OK)
+                     f.btnPreview.PerformClick()
+                     Ui.Answer(DialogResult.OK)
+                     f.btnPrint.PerformClick()
+                 End Sub, "DELETE FROM 打印校准表")
+        Assert.Equal({"设置打印机不存在,请重新在打印校准中设置打印机。", "设置打印机不存在,请重新在打印校准中设置打印机。"}, Ui.Messages)
     End Sub
 End Class
