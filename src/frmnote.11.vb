@@ -142,7 +142,7 @@ Partial Public Class frmnote
                                 Case "金额明细"
                                     temp.Columns.Add(reader("控件名称"), GetType(Double))
                                 Case "间隔框"
-                                    If reader("MT1") = 0 Then
+                                    If reader("MT1") = "金额间隔" Then
                                         temp.Columns.Add(reader("控件名称"), GetType(Double))
                                     Else
                                         temp.Columns.Add(reader("控件名称"), GetType(String))
@@ -249,6 +249,8 @@ Partial Public Class frmnote
                             cnn1.ExecuteNonQuery()
                         Next
                         cnn.Connection.Close()
+                        DS1.Tables("模板明细表").Clear()
+                        MyCommand2.Fill(DS1.Tables("模板明细表"))
                     Case vbNo
                         MyAddNew()
                         ' After saving as a new bill, the form returns to the new-bill state and

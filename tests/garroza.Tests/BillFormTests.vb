@@ -140,4 +140,44 @@ Public Class BillFormTests
                  End Sub, "DELETE FROM 打印校准表")
         Assert.Equal({"设置打印机不存在,请重新在打印校准中设置打印机。", "设置打印机不存在,请重新在打印校准中设置打印机。"}, Ui.Messages)
     End Sub
+
+    Private Shared Function Stored(name As String) As String
+        Return CStr(Session.Execute("SELECT 查询表数据 FROM 模板明细表 WHERE 控件名称=?", name))
+    End Function
+
+    ' 票据查询: the query grid answered by a double-click on one of its rows.
+    Private Shared Sub Query(f As frmnote, row As Integer, Optional look As Action(Of frmintegrate) = Nothing)
+        Ui.Answer(CType(Sub(q As Form)
+                            Dim g = CType(q, frmintegrate)
+                            If look IsNot Nothing Then look(g)
+                            g.C1FlexGrid1.Select(row, 0)
+                            Fire(g.C1FlexGrid1, "OnDoubleClick")
+                        End Sub, Action(Of Form)))
+        f.btnNotesql.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub NewBillsAreSavedAQueriedOneOverwrittenOrAddedAndAPipeRefused()
+        Dim cleared = ""
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2.5") : Type(f, "数量", "4")
+                     f.btnsave.PerformClick()
+                     f.Btnnew.PerformClick()
+                     cleared = Field(f, "单价").Text & "," & Field(f, "用途").Text & "," & Field(f, "金额").Text
+                     Type(f, "单价", "3") : Type(f, "用途", "a|b")
+                     f.btnsave.PerformClick()
+                     Type(f, "用途", "租金")
+                     f.btnsave.PerformClick()
+                     Query(f, 1)
+                     Type(f, "数量", "5")
+                     Ui.Answer(DialogResult.Yes)
+                     f.btnsave.PerformClick()
+                     Type(f, "用途", "运费")
+                     Ui.Answer(DialogResult.No)
+                     f.btnsave.PerformClick()
+                 End Sub)
+        Assert.Equal("0.00,,0.00", cleared)
+        Assert.Equal({"2.5|3|2.5", "5|0|5", "货款|租金|运费"}, {Stored("单价"), Stored("数量"), Stored("用途")}) ' bill 1 overwritten with 5, bill 3 added
+        Assert.Equal({"保存成功！", "数据中不能包括'|'字符,请修改！", "保存成功！", "数据已修改，是否覆盖原票据？[是]即覆盖；[否]即新增。", "保存成功！", "数据已修改，是否覆盖原票据？[是]即覆盖；[否]即新增。", "保存成功！"}, Ui.Messages)
+    End Sub
 End Class
