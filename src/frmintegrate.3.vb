@@ -87,7 +87,7 @@ Partial Public Class frmintegrate
                             mytableColud = mytableCasd.Add(.Item("控件名称"), GetType(Boolean))
                         Case "下拉框"
                             mytableColud = mytableCasd.Add(.Item("控件名称"), GetType(String))
-                        Case "条形码"
+                        Case "条形码", "图片"
                             mytableColud = mytableCasd.Add(.Item("控件名称"), GetType(String))
                     End Select
                 End With

@@ -61,6 +61,8 @@ Partial Public Class frmnote
                     Case "条形码"
                         MyBarcode = Me.BackPanel.Controls(y)
                         Tmbmx.Rows(y).Item("查询表数据") += t + MyBarcode.Value
+                    Case "图片"
+                        Tmbmx.Rows(y).Item("查询表数据") += t
                 End Select
             Next
             Me.Validate()

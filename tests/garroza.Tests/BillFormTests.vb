@@ -24,7 +24,7 @@ Public Class BillFormTests
         "('测试票据','转账','检查框',520,180,24,24,'',0,1,0,1,0,'√空','方式','','','','','','','',130,45,6,6,0,14,14,14)," & vbLf &
         "('测试票据','用途','编辑框',40,230,300,24,'货款',0,1,0,0,0,'文本','','居中','靠左','','','','','',10,57,75,6,0,15,15,15)," & vbLf &
         "('测试票据','邮编','间隔框',400,230,200,24,'',0,0,0,0,1,'编码','5','10','6','×','16','','','',100,57,50,6,8,16,16,16)," & vbLf &
-        "('测试票据','印章','图片',600,260,80,80,'',0,0,0,0,0,'seal.png','1','','','','','','','',150,65,20,20,0,17,20,20)," & vbLf &
+        "('测试票据','印章','图片',600,260,80,80,'',0,0,0,0,0,'seal.png','1','','','','','','','',150,65,20,20,0,17,0,0)," & vbLf &
         "('测试票据','条码','条形码',300,300,200,60,'',1,0,0,0,0,'15','012345678905','','默认','','','','','',75,75,50,15,0,18,18,18)," & vbLf &
         "('测试票据','说明','标签',40,300,200,24,'测试',0,0,0,0,0,'文本','','居中','靠左','','','','','',10,75,50,6,0,19,19,19);" & vbLf
 
@@ -179,5 +179,27 @@ Public Class BillFormTests
         Assert.Equal("0.00,,0.00", cleared)
         Assert.Equal({"2.5|3|2.5", "5|0|5", "货款|租金|运费"}, {Stored("单价"), Stored("数量"), Stored("用途")}) ' bill 1 overwritten with 5, bill 3 added
         Assert.Equal({"保存成功！", "数据中不能包括'|'字符,请修改！", "保存成功！", "数据已修改，是否覆盖原票据？[是]即覆盖；[否]即新增。", "保存成功！", "数据已修改，是否覆盖原票据？[是]即覆盖；[否]即新增。", "保存成功！"}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub SavedBillsAreListedLoadedAndPagedThrough()
+        Dim seen As New List(Of String), listed = ""
+        OpenBill(Sub(f)
+                     For Each use In {"货款", "租金", "运费"}
+                         Type(f, "用途", use) : f.btnsave.PerformClick() : f.Btnnew.PerformClick()
+                     Next
+                     Query(f, 2, Sub(g)
+                                     Dim grid = g.C1FlexGrid1, use = Enumerable.Range(0, grid.Cols.Count).First(Function(c) grid.Cols(c).Name = "用途")
+                                     listed = String.Join(",", Enumerable.Range(1, grid.Rows.Count - 1).Select(Function(r) grid(r, use)))
+                                 End Sub)
+                     seen.Add(Field(f, "用途").Text)
+                     For Each item In {f.最前页ToolStripMenuItem, f.下一页ToolStripMenuItem, f.最后页ToolStripMenuItem, f.上一页ToolStripMenuItem}
+                         item.PerformClick()
+                         seen.Add(Field(f, "用途").Text & If(f.下一页ToolStripMenuItem.Enabled, "", "|last") & If(f.上一页ToolStripMenuItem.Enabled, "", "|first"))
+                     Next
+                 End Sub)
+        Assert.Equal("货款,租金,运费", listed) ' the picture field comes first in the query order
+        Assert.Equal({"租金", "货款|first", "租金", "运费|last", "租金"}, seen)
+        Assert.Equal({"保存成功！", "保存成功！", "保存成功！"}, Ui.Messages)
     End Sub
 End Class
