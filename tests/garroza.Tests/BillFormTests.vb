@@ -24,18 +24,20 @@ Public Class BillFormTests
         "('测试票据','转账','检查框',520,180,24,24,'',0,1,0,1,0,'√空','方式','','','','','','','',130,45,6,6,0,14,14,14)," & vbLf &
         "('测试票据','用途','编辑框',40,230,300,24,'货款',0,1,0,0,0,'文本','','居中','靠左','','','','','',10,57,75,6,0,15,15,15)," & vbLf &
         "('测试票据','邮编','间隔框',400,230,200,24,'',0,0,0,0,1,'编码','5','10','6','×','16','','','',100,57,50,6,8,16,16,16)," & vbLf &
-        "('测试票据','印章','图片',600,260,80,80,'',0,0,0,0,0,'seal.png','1','','','','','','','',150,65,20,20,0,17,20,20)," & vbLf &
+        "('测试票据','印章','图片',600,260,80,80,'',0,0,0,0,0,'seal.png','1','','','','','','','',150,65,20,20,0,17,0,0)," & vbLf &
         "('测试票据','条码','条形码',300,300,200,60,'',1,0,0,0,0,'15','012345678905','','默认','','','','','',75,75,50,15,0,18,18,18)," & vbLf &
         "('测试票据','说明','标签',40,300,200,24,'测试',0,0,0,0,0,'文本','','居中','靠左','','','','','',10,75,50,6,0,19,19,19);" & vbLf
 
     ' Seeds the template, puts its name in the main window's grid cell and double-clicks it; act runs on the open bill.
-    Private Shared Sub OpenBill(act As Action(Of frmnote), ParamArray replies As Object())
+    Private Shared Sub OpenBill(act As Action(Of frmnote), Optional prep As String = Nothing, Optional replies As Object() = Nothing)
         Dim main = Session.LogIn()
         IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "背景图片", "EPSON630K(横向).jpg"), "bg.jpg")
+        IO.File.Copy(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "背景图片", "EPSON670K+(横向).jpg"), "seal.png")
         For Each q In Seed.Split(New String() {";" & vbLf}, StringSplitOptions.RemoveEmptyEntries)
             Session.Execute(q)
         Next
         Session.Execute("UPDATE 票据模板表 SET 背景图片=?", IO.Path.GetFullPath("bg.jpg"))
+        If prep IsNot Nothing Then Session.Execute(prep)
         Dim replyList As New List(Of Object)
         replyList.Add(CType(Sub(f As Form)
                                 Try
@@ -44,7 +46,7 @@ Public Class BillFormTests
                                     f.Close()
                                 End Try
                             End Sub, Action(Of Form)))
-        replyList.AddRange(replies)
+        If replies IsNot Nothing Then replyList.AddRange(replies)
         Ui.Answer(replyList.ToArray())
         main.Myflex(main.Myflex.RowSel, main.Myflex.ColSel) = "测试票据"
         GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(main.Myflex, {EventArgs.Empty})
@@ -54,6 +56,19 @@ Public Class BillFormTests
     Private Shared Function Field(f As frmnote, name As String) As Control
         Return f.BackPanel.Controls(name)
     End Function
+
+    ' Raises a control's own event as Windows does (OnMouseDown, OnGotFocus ...).
+    Private Shared Sub Fire(c As Control, name As String, Optional e As EventArgs = Nothing)
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
+    End Sub
+    Private Shared Sub Click(c As Control)
+        Fire(c, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 2, 2, 0)) : Fire(c, "OnClick")
+    End Sub
+
+    ' Types into an edit box as a user does: it gets the focus, takes the text and loses the focus.
+    Private Shared Sub Type(f As frmnote, name As String, text As String)
+        Fire(Field(f, name), "OnGotFocus") : Field(f, name).Text = text : Fire(Field(f, name), "OnLostFocus")
+    End Sub
 
     <Fact>
     Public Sub TheBillOpensWithEveryFieldAtItsPlace()
@@ -69,5 +84,122 @@ Public Class BillFormTests
         Assert.Equal("测试", text)
         Assert.NotNull(bg)
         Assert.Equal(New Point(40, 60), loc)
+    End Sub
+
+    <Fact>
+    Public Sub EnteredDataFillsFormulasLookupsAndGroupsAndTheQuotaMarksTheAmount()
+        Dim got As New Dictionary(Of String, Object)
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2.5") : Type(f, "数量", "4") : Type(f, "运费", "1")
+                     Dim payee = CType(Field(f, "收款人"), Mycombo).C1Combo1
+                     Click(payee) : payee.Text = "乙" : payee.OpenCombo() : payee.CloseCombo() : Fire(payee, "OnLostFocus")
+                     Click(Field(f, "现金")) : got("现金") = CType(Field(f, "现金"), Mycheckbox).Checked
+                     Click(Field(f, "转账"))
+                     For Each n In {"金额", "合计", "大写", "大写间隔", "收款人", "账号", "现金", "转账"}
+                         got(n & "'") = Field(f, n).Text
+                     Next
+                     got("明细") = CType(Field(f, "金额明细"), Mymoney).value
+                     f.Cmbquota.SelectedIndex = 3
+                     got("限额") = Field(f, "金额明细").Text
+                 End Sub)
+        Assert.Equal({"10.00", "11.00", "人民币壹拾壹元整", "×××壹壹零零", "乙公司", "222", " ", "√"}, {"金额'", "合计'", "大写'", "大写间隔'", "收款人'", "账号'", "现金'", "转账'"}.Select(Function(k) got(k)))
+        Assert.Equal(True, got("现金"))
+        Assert.Equal("11.00", got("明细"))
+        Assert.Equal("  ￥        ", got("限额"))
+        Assert.Empty(Ui.Messages)
+    End Sub
+
+    Private Shared ReadOnly PdfFolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
+    Private Shared Function Pdfs() As String()
+        Return If(IO.Directory.Exists(PdfFolder), IO.Directory.GetFiles(PdfFolder, "*.pdf"), New String() {})
+    End Function
+
+    <Fact>
+    Public Sub PreviewAndPrintGoToThePrinterAtThePageSize()
+        Dim before = Pdfs()
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2.5") : Type(f, "数量", "4")
+                     Ui.Answer(DialogResult.OK, DialogResult.OK) ' the preview's print button, the print dialog
+                     f.btnPreview.PerformClick()
+                     Ui.Answer(DialogResult.OK)
+                     f.btnPrint.PerformClick()
+                 End Sub)
+        Dim made = Function() Pdfs().Except(before).Select(Function(p) IO.File.ReadAllText(p, System.Text.Encoding.ASCII)).ToArray()
+        Assert.True(Ui.WaitFor(Function() made().Count(Function(t) t.TrimEnd().EndsWith("%%EOF")) = 2, 30))
+        Assert.All(made(), Sub(t) Assert.Contains("/MediaBox [0 0 566 283]", t)) ' 200 × 100 mm
+        Assert.Equal({"此版本已过期！请登录www.vendor.example下载最新版本。", "此版本已过期！请登录www.vendor.example下载最新版本。"}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub APrinterWithoutACalibrationRowIsRefused()
+        OpenBill(Sub(f)
+                     Ui.Answer(DialogResult.OK, DialogResult.OK)
+                     f.btnPreview.PerformClick()
+                     Ui.Answer(DialogResult.OK)
+                     f.btnPrint.PerformClick()
+                 End Sub, "DELETE FROM 打印校准表")
+        Assert.Equal({"设置打印机不存在,请重新在打印校准中设置打印机。", "设置打印机不存在,请重新在打印校准中设置打印机。"}, Ui.Messages)
+    End Sub
+
+    Private Shared Function Stored(name As String) As String
+        Return CStr(Session.Execute("SELECT 查询表数据 FROM 模板明细表 WHERE 控件名称=?", name))
+    End Function
+
+    ' 票据查询: the query grid answered by a double-click on one of its rows.
+    Private Shared Sub Query(f As frmnote, row As Integer, Optional look As Action(Of frmintegrate) = Nothing)
+        Ui.Answer(CType(Sub(q As Form)
+                            Dim g = CType(q, frmintegrate)
+                            If look IsNot Nothing Then look(g)
+                            g.C1FlexGrid1.Select(row, 0)
+                            Fire(g.C1FlexGrid1, "OnDoubleClick")
+                        End Sub, Action(Of Form)))
+        f.btnNotesql.PerformClick()
+    End Sub
+
+    <Fact>
+    Public Sub NewBillsAreSavedAQueriedOneOverwrittenOrAddedAndAPipeRefused()
+        Dim cleared = ""
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2.5") : Type(f, "数量", "4")
+                     f.btnsave.PerformClick()
+                     f.Btnnew.PerformClick()
+                     cleared = Field(f, "单价").Text & "," & Field(f, "用途").Text & "," & Field(f, "金额").Text
+                     Type(f, "单价", "3") : Type(f, "用途", "a|b")
+                     f.btnsave.PerformClick()
+                     Type(f, "用途", "租金")
+                     f.btnsave.PerformClick()
+                     Query(f, 1)
+                     Type(f, "数量", "5")
+                     Ui.Answer(DialogResult.Yes)
+                     f.btnsave.PerformClick()
+                     Type(f, "用途", "运费")
+                     Ui.Answer(DialogResult.No)
+                     f.btnsave.PerformClick()
+                 End Sub)
+        Assert.Equal("0.00,,0.00", cleared)
+        Assert.Equal({"2.5|3|2.5", "5|0|5", "货款|租金|运费"}, {Stored("单价"), Stored("数量"), Stored("用途")}) ' bill 1 overwritten with 5, bill 3 added
+        Assert.Equal({"保存成功！", "数据中不能包括'|'字符,请修改！", "保存成功！", "数据已修改，是否覆盖原票据？[是]即覆盖；[否]即新增。", "保存成功！", "数据已修改，是否覆盖原票据？[是]即覆盖；[否]即新增。", "保存成功！"}, Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub SavedBillsAreListedLoadedAndPagedThrough()
+        Dim seen As New List(Of String), listed = ""
+        OpenBill(Sub(f)
+                     For Each use In {"货款", "租金", "运费"}
+                         Type(f, "用途", use) : f.btnsave.PerformClick() : f.Btnnew.PerformClick()
+                     Next
+                     Query(f, 2, Sub(g)
+                                     Dim grid = g.C1FlexGrid1, use = Enumerable.Range(0, grid.Cols.Count).First(Function(c) grid.Cols(c).Name = "用途")
+                                     listed = String.Join(",", Enumerable.Range(1, grid.Rows.Count - 1).Select(Function(r) grid(r, use)))
+                                 End Sub)
+                     seen.Add(Field(f, "用途").Text)
+                     For Each item In {f.最前页ToolStripMenuItem, f.下一页ToolStripMenuItem, f.最后页ToolStripMenuItem, f.上一页ToolStripMenuItem}
+                         item.PerformClick()
+                         seen.Add(Field(f, "用途").Text & If(f.下一页ToolStripMenuItem.Enabled, "", "|last") & If(f.上一页ToolStripMenuItem.Enabled, "", "|first"))
+                     Next
+                 End Sub)
+        Assert.Equal("货款,租金,运费", listed) ' the picture field comes first in the query order
+        Assert.Equal({"租金", "货款|first", "租金", "运费|last", "租金"}, seen)
+        Assert.Equal({"保存成功！", "保存成功！", "保存成功！"}, Ui.Messages)
     End Sub
 End Class
