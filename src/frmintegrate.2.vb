@@ -149,7 +149,7 @@ Partial Public Class frmintegrate
                                         Case "金额明细"
                                             mytable.Columns(colindex).DataType = GetType(Double)
                                         Case "间隔框"
-                                            If dv(0).Item("MT1") = 0 Then
+                                            If dv(0).Item("MT1") = "金额间隔" Then
                                                 mytable.Columns(colindex).DataType = GetType(Double)
                                             Else
                                                 mytable.Columns(colindex).DataType = GetType(String)

@@ -28,13 +28,13 @@ Partial Public Class BillFormTests
                      listed = no.Addrowdata
                      no.C1Combo1.Text = "A0100"
                      f.btnsave.PerformClick()
-                 End Sub,
+                 End Sub, Nothing, {
                  CType(Sub(r As Form)
                            Dim g = CType(r, frmnotereg)
                            g.TxtPrefix.Text = "A" : g.Txtbegin.Text = "0098" : g.NumericUpDown1.Value = 3
                            g.btnAdd.PerformClick()
                            g.btnOK.PerformClick()
-                       End Sub, Action(Of Form)))
+                       End Sub, Action(Of Form))})
         Assert.Equal("NO001;NO002;NO003;A0098;A0099;A0100", listed)
         Assert.Equal("NO001;NO002;NO003;A0098;A0099", Ledger("SELECT 票据号码 FROM 票据模板表"))
         Assert.Equal("A0100", Ledger("SELECT 查询表数据 FROM 模板明细表 WHERE 控件名称='号码'"))
@@ -51,7 +51,7 @@ Partial Public Class BillFormTests
                      Field(f, "账号").Text = "555"
                      Press(Field(f, "账号"), "OnMouseDown")
                      f.btnSavedata.PerformClick()
-                 End Sub,
+                 End Sub, Nothing, {
                  CType(Sub(d As Form)
                            Dim g = CType(d, frmData)
                            g.btnaddrow.PerformClick()
@@ -59,7 +59,7 @@ Partial Public Class BillFormTests
                            grid(4, 0) = "丁公司" : grid(4, 1) = "444" : grid(1, 1) = "110"
                            g.btnsave.PerformClick()
                            g.Close()
-                       End Sub, Action(Of Form)))
+                       End Sub, Action(Of Form))})
         Assert.Equal("甲公司|乙公司|丙公司|丁公司|Ding", Ledger("SELECT 数值 FROM 资料表 WHERE 列名='名称'"))
         Assert.Equal("110|222|333|444|555", Ledger("SELECT 数值 FROM 资料表 WHERE 列名='账号'"))
         Assert.Contains("保存资料成功！", Ui.Messages)
@@ -77,7 +77,7 @@ Partial Public Class BillFormTests
                      CType(Field(f, "金额"), Mytextbox).Value = "36"
                      f.btnCreateNote.DropDownItems(0).PerformClick()
                      shown = f.Text : payee = Field(f, "收款单位").Text : account = Field(f, "账户").Text : total = Field(f, "总额").Text
-                 End Sub,
+                 End Sub, Nothing, {
                  CType(Sub(r As Form)
                            Dim g = CType(r, frmrelationnote)
                            g.cmbrelation.Text = "目标票据"
@@ -85,7 +85,7 @@ Partial Public Class BillFormTests
                            g.C1FlexGrid1(1, 0) = "金额" : g.C1FlexGrid1(1, 1) = "总额"
                            g.btncreate.PerformClick()
                            g.btnok.PerformClick()
-                       End Sub, Action(Of Form)))
+                       End Sub, Action(Of Form))})
         Assert.Equal("收款人=收款单位;金额=总额", Ledger("SELECT 关联字段 FROM 票据模板表 WHERE 票据模板名称='测试票据'"))
         Assert.Equal({"目标票据", "乙公司", "222", "36.00"}, {shown, payee, account, total})
     End Sub
@@ -96,7 +96,7 @@ Partial Public Class BillFormTests
         OpenBill(Sub(f)
                      f.btnFormula.PerformClick()
                      locked = CType(Field(f, "运费"), Mytextbox).ReadOnly
-                 End Sub,
+                 End Sub, Nothing, {
                  CType(Sub(e As Form)
                            Dim g = CType(e, frmformula)
                            g.RichTextBox1.Text = "[运费]=[单价]+[数量]"
@@ -105,7 +105,7 @@ Partial Public Class BillFormTests
                            g.RichTextBox1.Text = ""
                            g.导入公式ToolStripMenuItem.PerformClick()
                            g.btnok.PerformClick()
-                       End Sub, Action(Of Form)), file, file)
+                       End Sub, Action(Of Form)), file, file})
         Assert.Equal("[运费]=[单价]+[数量]", exported)
         Assert.Equal("[运费]=[单价]+[数量]", Ledger("SELECT 模板公式 FROM 票据模板表 WHERE 票据模板名称='测试票据'"))
         Assert.True(locked)
@@ -123,7 +123,7 @@ Partial Public Class BillFormTests
                      before = Field(f, "说明").Text & Field(f, "收款人").Text
                      f.导入票据数据ToolStripMenuItem1.PerformClick()
                      after = String.Join(",", {"收款人", "单价", "条码", "说明"}.Select(Function(n) CStr(CallByName(Field(f, n), If(n = "收款人", "Text", "Value"), CallType.Get))))
-                 End Sub, file, file)
+                 End Sub, Nothing, {file, file})
         Assert.Equal(19, IO.File.ReadAllText(file).Split("|"c).Length)
         Assert.Equal("", before)
         Assert.Equal("乙公司,12,012345678905,测试", after)

@@ -240,14 +240,14 @@ Public Class IntegrateTests
                                Dim fg = d.C1FlexGrid1
                                fg.Cols.Count = 4 : fg.Rows.Count = 3
                                fg(0, 1) = "名称" : fg(0, 2) = "钱" : fg(0, 3) = "说明"
-                               fg(1, 0) = "测试票" : fg(1, 1) = "收款人" : fg(1, 2) = "金额" : fg(1, 3) = "号码"
-                               fg(2, 0) = "乙票" : fg(2, 1) = "付款人" : fg(2, 2) = "合计" : fg(2, 3) = "备注"
+                               fg(1, 0) = "测试票" : fg(1, 1) = "收款人" : fg(1, 2) = "金额" : fg(1, 3) = "小写金额"
+                               fg(2, 0) = "乙票" : fg(2, 1) = "付款人" : fg(2, 2) = "合计" : fg(2, 3) = "合计"
                                d.btnok.PerformClick()
                            End Sub, Action(Of Form)))
         Assert.Equal("对照", menu)
         Assert.Equal("甲,乙,丙,张,李", Rows(g.C1FlexGrid1, 1))
         Assert.Equal("10,6,10,,200", Rows(g.C1FlexGrid1, 2))
-        Assert.Equal("NO00123,NO00124,NO00125,x,y", Rows(g.C1FlexGrid1, 3))
+        Assert.Equal("1234.5,6,10,,200", Rows(g.C1FlexGrid1, 3))
     End Sub
 
     <Fact>
