@@ -10,6 +10,7 @@ Public Class Ui
     Public Shared ReadOnly Messages As New List(Of String)
     Private Shared ReadOnly Replies As New Queue(Of Object)
     Private Shared ReadOnly Seen As New HashSet(Of Form)
+    Private Shared ReadOnly Pressed As New Dictionary(Of Form, Object)
     Private Shared WithEvents Ticker As Timer
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
@@ -25,6 +26,7 @@ Public Class Ui
         Messages.Clear()
         Replies.Clear()
         Seen.Clear()
+        Pressed.Clear()
     End Sub
 
     ' Pumps the message loop until the condition holds or the time runs out.
@@ -38,18 +40,25 @@ Public Class Ui
         Return True
     End Function
 
+    ' A message box's reply, or its first button.
+    Private Shared Sub Press(box As Form)
+        If Pressed(box) Is Nothing Then
+            CType(box.GetType().GetField("buttons", Hidden).GetValue(box), Button())(0).PerformClick()
+        Else
+            box.DialogResult = CType(Pressed(box), DialogResult)
+        End If
+    End Sub
+
     Private Shared Sub Ticker_Tick(sender As Object, e As EventArgs) Handles Ticker.Tick
         For Each f In Application.OpenForms.Cast(Of Form).ToArray()
+            If Pressed.ContainsKey(f) AndAlso f.Visible Then Press(f) ' pressed before its modal loop had started
             If Not f.Modal OrElse Not f.Visible OrElse Seen.Contains(f) Then Continue For
             Dim kind = f.GetType().Name
             If kind = "MessageBoxForm" Then
                 Seen.Add(f)
                 Messages.Add(CStr(f.GetType().GetField("msgbox_text", Hidden).GetValue(f)))
-                If Replies.Count > 0 AndAlso TypeOf Replies.Peek() Is DialogResult Then
-                    f.DialogResult = CType(Replies.Dequeue(), DialogResult)
-                Else
-                    CType(f.GetType().GetField("buttons", Hidden).GetValue(f), Button())(0).PerformClick()
-                End If
+                Pressed(f) = If(Replies.Count > 0 AndAlso TypeOf Replies.Peek() Is DialogResult, Replies.Dequeue(), Nothing)
+                Press(f)
             ElseIf Replies.Count > 0 Then
                 Seen.Add(f)
                 Dim reply = Replies.Dequeue()
