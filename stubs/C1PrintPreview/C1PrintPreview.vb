@@ -18,12 +18,28 @@ Namespace C1.Win.C1PrintPreview
         Inherits UserControl
         Implements ISupportInitialize
 
-        Private ReadOnly ppc As New PrintPreviewControl
+        Private ReadOnly ppc As New PageView
         Private ReadOnly tb As New ToolStrip
         Private ReadOnly lblPage As New ToolStripLabel
         Private WithEvents doc As PrintDocument
         Private pages, counting As Integer
         Private printing, previewing As Boolean
+
+        ' Mono renders the pages while painting; a message box a page shows repaints the control, which must not
+        ' render them again while the first rendering runs.
+        Private Class PageView
+            Inherits PrintPreviewControl
+            Private rendering As Boolean
+            Protected Overrides Sub OnPaint(ByVal e As PaintEventArgs)
+                If rendering Then Return
+                rendering = True
+                Try
+                    MyBase.OnPaint(e)
+                Finally
+                    rendering = False
+                End Try
+            End Sub
+        End Class
 
         Public Sub New()
             ppc.Dock = DockStyle.Fill
