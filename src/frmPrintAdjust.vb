@@ -97,7 +97,11 @@ Public Class frmPrintAdjust
         End Try
     End Sub
 
-    Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintDocument_PrintPage(ByVal sender As Object, ByVal pe As System.Drawing.Printing.PrintPageEventArgs)
+        PrintPages.DrawOnBitmap(pe, AddressOf DrawPage)
+    End Sub
+
+    Private Sub DrawPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Try
             ' Printer coordinates are in hundredths of an inch, so 39 is about 9.9 mm (0.39 ×
             ' 25.4), close to the 10 mm default margin, and each line runs from about 20 mm to 40

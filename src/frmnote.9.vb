@@ -16,10 +16,10 @@ Partial Public Class frmnote
 
 #Region " 打印文档 "
     Private Sub PrintDocument_PrintPage(ByVal sender As System.Object, ByVal pe As System.Drawing.Printing.PrintPageEventArgs)
-        ' Mono's printer Graphics sets text at 100/72 of its place: the page is drawn in hundredths of an inch on a bitmap of 312.5 dots an inch (its fonts at 96) that is printed.
-        Dim page As New Bitmap(CInt(pe.PageBounds.Width * 3.125), CInt(pe.PageBounds.Height * 3.125))
-        Dim e As New System.Drawing.Printing.PrintPageEventArgs(Graphics.FromImage(page), pe.MarginBounds, pe.PageBounds, pe.PageSettings)
-        e.Graphics.ScaleTransform(3.125F, 3.125F)
+        PrintPages.DrawOnBitmap(pe, AddressOf DrawPage)
+    End Sub
+
+    Private Sub DrawPage(ByVal e As System.Drawing.Printing.PrintPageEventArgs)
         Try
             If batchcount > 0 Then
                 For i As Int16 = 0 To BackPanel.Controls.Count - 1
@@ -285,10 +285,7 @@ Partial Public Class frmnote
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
-        e.Graphics.Dispose()
-        pe.Graphics.DrawImage(page, 0, 0, pe.PageBounds.Width, pe.PageBounds.Height)
-        pe.HasMorePages = e.HasMorePages
-        page.Dispose()
+
     End Sub
 #End Region
 
