@@ -2,7 +2,7 @@ Imports System.Windows.Forms
 Imports C1.Win.C1Input
 
 ''' <summary>
-''' All behaviour comes from the designer part: borderless, form previews keys (not double-buffered: Mono then paints no background image).
+''' All behaviour comes from the designer part: borderless, double-buffered, form previews keys.
 ''' </summary>
 Public Class frmMDIchild
 

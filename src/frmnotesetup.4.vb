@@ -20,7 +20,7 @@ Partial Public Class frmnotesetup
                 Exit Sub
             End If
 
-            MDIchild.BackgroundImage = Image.FromFile(DS1.Tables("票据模板表").Rows(0).Item("背景图片"))
+            MDIchild.BackgroundImage = New Bitmap(Image.FromFile(DS1.Tables("票据模板表").Rows(0).Item("背景图片")))
 
             If MDIchild.BackgroundImage.Size.Height <= (Me.Height - 128) And MDIchild.BackgroundImage.Size.Width <= (Me.Width - 8) Then
 
