@@ -141,6 +141,39 @@ Public Class BillFormTests
         Assert.Equal({"设置打印机不存在,请重新在打印校准中设置打印机。", "设置打印机不存在,请重新在打印校准中设置打印机。"}, Ui.Messages)
     End Sub
 
+    Private Shared Function Act(a As Action(Of Form)) As Object
+        Return a
+    End Function
+
+    ' 批量套打: two rows typed into the batch grid and kept on 连续套打's question print as one document of two pages;
+    ' 单页套打 then asks for each page by its number and refuses one past the last.
+    <Fact>
+    Public Sub BatchRowsPrintAsOneDocumentOrPageByPage()
+        Dim before = Pdfs()
+        Dim print = {Act(Sub(p) CType(p, frmPreview).c1pBtnFilePrint1.PerformClick()), Act(Sub(d) d.DialogResult = DialogResult.OK)}
+        Dim page = Function(n As String) Act(Sub(b)
+                                                 b.Controls.OfType(Of TextBox)().First().Text = n
+                                                 b.AcceptButton.PerformClick()
+                                             End Sub)
+        OpenBill(Sub(f)
+                     Ui.Answer(Act(Sub(b)
+                                       Dim g = CType(b, frmintegrate).C1FlexGrid1
+                                       CType(b, frmintegrate).btnaddrow.PerformClick() : CType(b, frmintegrate).btnaddrow.PerformClick()
+                                       Dim c = Enumerable.Range(0, g.Cols.Count).First(Function(j) CStr(g(0, j)) = "用途")
+                                       g(1, c) = "甲" : g(2, c) = "乙"
+                                       CType(b, frmintegrate).btnrun.PerformClick()
+                                   End Sub), DialogResult.Yes, print(0), print(1))
+                     f.btnbatchprint.PerformClick()
+                     Ui.Answer(Act(Sub(b) CType(b, frmintegrate).btnalone.PerformClick()), print(0), print(1), page("3"), page("1"), page("2"))
+                     f.btnbatchprint.PerformClick()
+                 End Sub)
+        Assert.Equal("甲|乙", Session.Execute("SELECT 套打表数据 FROM 模板明细表 WHERE 控件名称='用途'"))
+        Dim made = Function() Pdfs().Except(before).Select(Function(p) IO.File.ReadAllText(p, System.Text.Encoding.ASCII)).Where(Function(t) t.TrimEnd().EndsWith("%%EOF")).ToArray()
+        Assert.True(Ui.WaitFor(Function() made().Length = 3, 60))
+        Assert.Equal({1, 1, 2}, made().Select(Function(t) System.Text.RegularExpressions.Regex.Matches(t, "/Type\s*/Page(?!s)").Count).OrderBy(Function(n) n))
+        Assert.Contains("输入的页码不存在，请重新输入！", Ui.Messages)
+    End Sub
+
     Private Shared Function Stored(name As String) As String
         Return CStr(Session.Execute("SELECT 查询表数据 FROM 模板明细表 WHERE 控件名称=?", name))
     End Function

@@ -4,8 +4,8 @@ Imports System.Reflection
 
 ' Test helper: answers the program's modal windows so that a job's own handler runs to its end.
 ' Each reply is taken by the next modal window that opens: a DialogResult presses that button of a
-' message box or closes a form with it, a String is typed into a file dialog, an Action(Of Form) fills
-' one of the program's own dialogs (the windows it opens are answered in turn). A message box with no reply left is pressed with its first button.
+' message box or closes a form with it, a String is typed into a file dialog, an Action(Of Form) runs on
+' the window, its own or a system one (the windows it opens are answered in turn). A message box with no reply left is pressed with its first button.
 Public Class Ui
     Public Shared ReadOnly Messages As New List(Of String)
     Private Shared ReadOnly Replies As New Queue(Of Object)
@@ -62,15 +62,11 @@ Public Class Ui
             ElseIf Replies.Count > 0 Then
                 Seen.Add(f)
                 Dim reply = Replies.Dequeue()
-                If kind = "DialogForm" Then
+                If TypeOf reply Is String Then
                     Dim owner = f.GetType().GetField("owner", Hidden).GetValue(f)
-                    If TypeOf reply Is DialogResult Then
-                        f.DialogResult = CType(reply, DialogResult)
-                    Else
-                        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), Control).Text = CStr(reply)
-                        Dim ok = CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(owner), Button)
-                        f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
-                    End If
+                    CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(owner), Control).Text = CStr(reply)
+                    Dim ok = CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(owner), Button)
+                    f.BeginInvoke(New MethodInvoker(AddressOf ok.PerformClick))
                 ElseIf TypeOf reply Is DialogResult Then
                     f.DialogResult = CType(reply, DialogResult)
                 Else
