@@ -36,16 +36,12 @@ Namespace C1.Win.C1FlexGrid
         Public Event BeforeEdit As RowColEventHandler
         Public Event KeyPressEdit As KeyPressEditEventHandler
         Public Event RowColChange As EventHandler
-        Public Event BeforeRowColChange As RangeEventHandler
         Public Event AfterRowColChange As RangeEventHandler
         Public Event BeforeSelChange As RangeEventHandler
         Public Event AfterSelChange As RangeEventHandler
         Public Event BeforeScroll As RangeEventHandler
-        Public Event AfterScroll As RangeEventHandler
         Public Event AfterResizeColumn As RowColEventHandler
-        Public Event AfterSort As EventHandler
         Public Event BeforeDoubleClick As BeforeMouseDownEventHandler
-        Public Event BeforeMouseDown As BeforeMouseDownEventHandler
         Public Event MouseHoverCell As EventHandler
 
         Public Sub New()
@@ -200,7 +196,6 @@ Namespace C1.Win.C1FlexGrid
                 LayoutChanged()
             End Set
         End Property
-        Public Property DataMember As String = ""
 
         Public Property Row As Integer
             Get
@@ -239,11 +234,6 @@ Namespace C1.Win.C1FlexGrid
                 Return _mouseRow
             End Get
         End Property
-        Public ReadOnly Property MouseCol As Integer
-            Get
-                Return _mouseCol
-            End Get
-        End Property
         Public ReadOnly Property Selection As CellRange
             Get
                 Return New CellRange(Me, _row, _col, _row, _col)
@@ -256,11 +246,6 @@ Namespace C1.Win.C1FlexGrid
             Set(ByVal value As Point)
                 SetScroll(-value.X, -value.Y)
             End Set
-        End Property
-        Public ReadOnly Property TopRow As Integer
-            Get
-                Return VisibleRows().Item1
-            End Get
         End Property
         Public ReadOnly Property BottomRow As Integer
             Get
@@ -296,16 +281,6 @@ Namespace C1.Win.C1FlexGrid
                 Invalidate()
             End Set
         End Property
-        Public Function GetData(ByVal row As Integer, ByVal col As Integer) As Object
-            Return Item(row, col)
-        End Function
-        Public Function SetData(ByVal row As Integer, ByVal col As Integer, ByVal value As Object) As Boolean
-            Item(row, col) = value
-            Return True
-        End Function
-        Public Function GetDataDisplay(ByVal row As Integer, ByVal col As Integer) As String
-            Return CellText(row, col)
-        End Function
 
         Private Shared Function Coerce(ByVal v As Object, ByVal t As Type, ByVal bound As Boolean) As Object
             If v Is Nothing OrElse IsDBNull(v) Then Return If(bound, DBNull.Value, v)
@@ -410,7 +385,6 @@ Namespace C1.Win.C1FlexGrid
                 Rows.List.InsertRange(Rows.Fixed, sorted)
             End If
             Invalidate()
-            RaiseEvent AfterSort(Me, EventArgs.Empty)
         End Sub
         Private Shared Function CompareValues(ByVal a As Object, ByVal b As Object) As Integer
             Dim na As Boolean = a Is Nothing OrElse IsDBNull(a), nb As Boolean = b Is Nothing OrElse IsDBNull(b)
@@ -487,7 +461,6 @@ Namespace C1.Win.C1FlexGrid
             If r = _row AndAlso c = _col Then Return
             FinishEdit(True)
             Dim e As New RangeEventArgs(SelRange(_row, _col), SelRange(r, c))
-            RaiseEvent BeforeRowColChange(Me, e)
             RaiseEvent BeforeSelChange(Me, e)
             If e.Cancel Then Return
             _row = r : _col = c : _moved = True
@@ -510,9 +483,6 @@ Namespace C1.Win.C1FlexGrid
         End Sub
         Public Overloads Sub [Select](ByVal row As Integer, ByVal col As Integer, ByVal row2 As Integer, ByVal col2 As Integer)
             [Select](row, col)
-        End Sub
-        Public Sub ShowCell(ByVal row As Integer, ByVal col As Integer)
-            EnsureVisible(row, col)
         End Sub
 
         Private Sub ClampCursor()
@@ -748,7 +718,6 @@ Namespace C1.Win.C1FlexGrid
             If _hs.Visible AndAlso _hs.Value <> _sx Then _hs.Value = _sx
             If _editing Then FinishEdit(True)
             Invalidate()
-            RaiseEvent AfterScroll(Me, e)
         End Sub
         Private Sub EnsureVisible(ByVal r As Integer, ByVal c As Integer)
             If r < 0 OrElse c < 0 OrElse r >= Rows.Count OrElse c >= Cols.Count Then Return
@@ -842,9 +811,7 @@ Namespace C1.Win.C1FlexGrid
         Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
             If Not ContainsFocus Then Focus()
             FinishEdit(True)
-            Dim bm As New BeforeMouseDownEventArgs(e.Button, e.Clicks, e.X, e.Y)
-            RaiseEvent BeforeMouseDown(Me, bm)
-            If Not bm.Cancel AndAlso e.Button = MouseButtons.Left Then
+            If e.Button = MouseButtons.Left Then
                 Dim h As Point = HitTest(e.X, e.Y)
                 If h.X >= 0 AndAlso h.Y < 0 AndAlso AllowAddNew AndAlso View Is Nothing AndAlso Rows.Count >= Rows.Fixed Then Rows.Count += 1 : h = HitTest(e.X, e.Y) ' the new row below the last
                 Dim rc As Integer = ResizeColAt(e.X, e.Y)

@@ -6,7 +6,6 @@ Namespace C1.Win.C1FlexGrid
         Private _visible As Boolean = True
         Private _style As CellStyle
         Public Property DataType As Type
-        Public Property UserData As Object
         Public MustOverride ReadOnly Property Index As Integer
         Public Property Visible As Boolean
             Get
@@ -139,11 +138,6 @@ Namespace C1.Win.C1FlexGrid
             Get
                 If _fixedStyle Is Nothing Then _fixedStyle = New CellStyle(Grid, Nothing, "")
                 Return _fixedStyle
-            End Get
-        End Property
-        Public ReadOnly Property StyleFixed As CellStyle
-            Get
-                Return StyleFixedNew
             End Get
         End Property
         Friend ReadOnly Property OwnFixedStyle As CellStyle

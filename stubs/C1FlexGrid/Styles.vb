@@ -129,7 +129,6 @@ Namespace C1.Win.C1FlexGrid
         Public ReadOnly Property Alternate As CellStyle
         Public ReadOnly Property Focus As CellStyle
         Public ReadOnly Property Frozen As CellStyle
-        Public ReadOnly Property EmptyArea As CellStyle
         Public ReadOnly Property Editor As CellStyle
         Public ReadOnly Property NewRow As CellStyle
         Friend Sub New(ByVal grid As C1FlexGrid)
@@ -144,7 +143,6 @@ Namespace C1.Win.C1FlexGrid
             Alternate = Add(New CellStyle(grid, Normal, "Alternate"))
             Focus = Add(New CellStyle(grid, Normal, "Focus"))
             Frozen = Add(New CellStyle(grid, Normal, "Frozen"))
-            EmptyArea = Add(New CellStyle(grid, Normal, "EmptyArea"))
             Editor = Add(New CellStyle(grid, Normal, "Editor"))
             NewRow = Add(New CellStyle(grid, Normal, "NewRow"))
         End Sub
@@ -172,24 +170,9 @@ Namespace C1.Win.C1FlexGrid
             r1 = Math.Min(row1, row2) : r2 = Math.Max(row1, row2)
             c1 = Math.Min(col1, col2) : c2 = Math.Max(col1, col2)
         End Sub
-        Public ReadOnly Property TopRow As Integer
-            Get
-                Return r1
-            End Get
-        End Property
         Public ReadOnly Property BottomRow As Integer
             Get
                 Return r2
-            End Get
-        End Property
-        Public ReadOnly Property LeftCol As Integer
-            Get
-                Return c1
-            End Get
-        End Property
-        Public ReadOnly Property RightCol As Integer
-            Get
-                Return c2
             End Get
         End Property
         Public ReadOnly Property IsValid As Boolean

@@ -78,12 +78,6 @@ Namespace C1.Win.C1PrintPreview
             End Get
         End Property
 
-        Public ReadOnly Property PageCount As Integer
-            Get
-                Return pages
-            End Get
-        End Property
-
         Public Property StartPage As Integer
             Get
                 Return ppc.StartPage

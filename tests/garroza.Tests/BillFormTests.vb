@@ -141,30 +141,26 @@ Public Class BillFormTests
         Assert.Equal({"设置打印机不存在,请重新在打印校准中设置打印机。", "设置打印机不存在,请重新在打印校准中设置打印机。"}, Ui.Messages)
     End Sub
 
-    Private Shared Function Act(a As Action(Of Form)) As Object
-        Return a
-    End Function
-
     ' 批量套打: two rows typed into the batch grid and kept on 连续套打's question print as one document of two pages;
     ' 单页套打 then asks for each page by its number and refuses one past the last.
     <Fact>
     Public Sub BatchRowsPrintAsOneDocumentOrPageByPage()
         Dim before = Pdfs()
-        Dim print = {Act(Sub(p) CType(p, frmPreview).c1pBtnFilePrint1.PerformClick()), Act(Sub(d) d.DialogResult = DialogResult.OK)}
-        Dim page = Function(n As String) Act(Sub(b)
+        Dim print = {Ui.Act(Sub(p) CType(p, frmPreview).c1pBtnFilePrint1.PerformClick()), Ui.Act(Sub(d) d.DialogResult = DialogResult.OK)}
+        Dim page = Function(n As String) Ui.Act(Sub(b)
                                                  b.Controls.OfType(Of TextBox)().First().Text = n
                                                  b.AcceptButton.PerformClick()
                                              End Sub)
         OpenBill(Sub(f)
-                     Ui.Answer(Act(Sub(b)
-                                       Dim g = CType(b, frmintegrate).C1FlexGrid1
-                                       CType(b, frmintegrate).btnaddrow.PerformClick() : CType(b, frmintegrate).btnaddrow.PerformClick()
+                     Ui.Answer(Ui.Act(Sub(b)
+                                       Dim batch = CType(b, frmintegrate), g = batch.C1FlexGrid1
+                                       batch.btnaddrow.PerformClick() : batch.btnaddrow.PerformClick()
                                        Dim c = Enumerable.Range(0, g.Cols.Count).First(Function(j) CStr(g(0, j)) = "用途")
                                        g(1, c) = "甲" : g(2, c) = "乙"
-                                       CType(b, frmintegrate).btnrun.PerformClick()
+                                       batch.btnrun.PerformClick()
                                    End Sub), DialogResult.Yes, print(0), print(1))
                      f.btnbatchprint.PerformClick()
-                     Ui.Answer(Act(Sub(b) CType(b, frmintegrate).btnalone.PerformClick()), print(0), print(1), page("3"), page("1"), page("2"))
+                     Ui.Answer(Ui.Act(Sub(b) CType(b, frmintegrate).btnalone.PerformClick()), print(0), print(1), page("3"), page("1"), page("2"))
                      f.btnbatchprint.PerformClick()
                  End Sub)
         Assert.Equal("甲|乙", Session.Execute("SELECT 套打表数据 FROM 模板明细表 WHERE 控件名称='用途'"))

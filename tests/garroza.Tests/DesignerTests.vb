@@ -15,10 +15,6 @@ Public Class DesignerTests
         Session.Execute("INSERT INTO 票据模板表(票据种类,票据模板名称,背景图片,页宽,页高,横向,所属上级) VALUES ('支票',?,'背景图片/t.jpg',200,100,1,'P')", name)
     End Sub
 
-    Private Shared Function Act(a As Action(Of Form)) As Object
-        Return a
-    End Function
-
     ' 票据设计 in the main window's left grid (row 5) opens frmmbxz.
     Private Shared Sub OpenManager(main As frmmain)
         main.Myselitem.Row = 5
@@ -87,13 +83,13 @@ Public Class DesignerTests
     Public Sub ANewTemplateIsCheckedThenStoredWithItsPictureRelative()
         Dim main = Session.LogIn()
         Dim pic = Path.Combine(Directory.GetCurrentDirectory(), "背景图片", "EPSON630K(横向).jpg")
-        Ui.Answer(Act(Sub(f)
+        Ui.Answer(Ui.Act(Sub(f)
                           CType(f, frmmbxz).btnnew.PerformClick()
                           Assert.Contains("T1", CType(f, frmmbxz).ListBox1.Items.Cast(Of String))
                           f.Close()
                       End Sub),
-                  Act(Sub(f) CType(f, frmCreatTemp).btnok.PerformClick()),
-                  Act(Sub(f)
+                  Ui.Act(Sub(f) CType(f, frmCreatTemp).btnok.PerformClick()),
+                  Ui.Act(Sub(f)
                           Dim n = CType(f, frmNewTemp)
                           n.btnok.PerformClick()
                           n.Tempname.Text = "T1" : n.btnok.PerformClick()
@@ -116,15 +112,15 @@ Public Class DesignerTests
         For Each n In {"a", "b"}
             Session.Execute("INSERT INTO 模板明细表(票据种类,票据模板名称,控件名称,M控件类型,M加锁) VALUES ('支票','S',?,'标签',1)", n)
         Next
-        Ui.Answer(Act(Sub(f)
+        Ui.Answer(Ui.Act(Sub(f)
                           CType(f, frmmbxz).btnnew.PerformClick()
                           f.Close()
                       End Sub),
-                  Act(Sub(f)
+                  Ui.Act(Sub(f)
                           CType(f, frmCreatTemp).CreateTemp.Checked = False
                           CType(f, frmCreatTemp).btnok.PerformClick()
                       End Sub),
-                  Act(Sub(f)
+                  Ui.Act(Sub(f)
                           Dim c = CType(f, frmCopyTemp)
                           c.btnok.PerformClick()
                           c.Tempname.Text = "S"
@@ -145,11 +141,11 @@ Public Class DesignerTests
         Dim main = Session.LogIn()
         Seed("T")
         Dim drawn As New List(Of String)
-        Ui.Answer(Act(Sub(f)
+        Ui.Answer(Ui.Act(Sub(f)
                           CType(f, frmmbxz).btndesign.PerformClick()
                           f.Close()
                       End Sub),
-                  Act(Sub(f)
+                  Ui.Act(Sub(f)
                           Dim d = CType(f, frmnotesetup)
                           Assert.Equal(New Size(400, 200), Page(d).BackgroundImage.Size)
                           Dim kinds As ToolStripItem() = {d.标签ToolStripMenuItem, d.btnTextbox, d.日期ToolStripMenuItem, d.btnCombo, d.金额明细ToolStripMenuItem,
@@ -293,12 +289,12 @@ Public Class DesignerTests
         d.复制ToolStripMenuItem.PerformClick()
         d.粘贴ToolStripMenuItem.PerformClick()
         Assert.Equal(New Point(108, 28), Page(d).Controls("标签1").Location)
-        Ui.Answer(Act(Sub(f)
+        Ui.Answer(Ui.Act(Sub(f)
                           Dim t = CType(f, frmTab)
                           t.ListBox1.SelectedIndex = 2 : t.btnup.PerformClick() : t.btnup.PerformClick()
                           t.btnok.PerformClick()
                       End Sub),
-                  Act(Sub(f) f.Close()), DialogResult.Yes)
+                  Ui.Act(Sub(f) f.Close()), DialogResult.Yes)
         d.TAB键顺序ToolStripMenuItem.PerformClick()
         d.公式编辑器ToolStripMenuItem.PerformClick()
         d.全部智能打印定位ToolStripMenuItem.PerformClick()

@@ -22,6 +22,11 @@ Public Class Ui
         Ticker.Start()
     End Sub
 
+    ' An action as a reply (a lambda alone is no Object).
+    Public Shared Function Act(a As Action(Of Form)) As Object
+        Return a
+    End Function
+
     Public Shared Sub Reset()
         Messages.Clear()
         Replies.Clear()
