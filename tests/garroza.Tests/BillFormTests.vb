@@ -145,7 +145,7 @@ Public Class BillFormTests
     ' 单页套打 then asks for each page by its number and refuses one past the last.
     <Fact>
     Public Sub BatchRowsPrintAsOneDocumentOrPageByPage()
-        Dim before = Pdfs()
+        Dim before = Pdfs(), width = 0
         Dim print = {Ui.Act(Sub(p) CType(p, frmPreview).c1pBtnFilePrint1.PerformClick()), Ui.Act(Sub(d) d.DialogResult = DialogResult.OK)}
         Dim page = Function(n As String) Ui.Act(Sub(b)
                                                  b.Controls.OfType(Of TextBox)().First().Text = n
@@ -156,13 +156,14 @@ Public Class BillFormTests
                                        Dim batch = CType(b, frmintegrate), g = batch.C1FlexGrid1
                                        batch.btnaddrow.PerformClick() : batch.btnaddrow.PerformClick()
                                        Dim c = Enumerable.Range(0, g.Cols.Count).First(Function(j) CStr(g(0, j)) = "用途")
-                                       g(1, c) = "甲" : g(2, c) = "乙"
+                                       g(1, c) = "甲" : g(2, c) = "乙" : width = g.Cols(c).Width
                                        batch.btnrun.PerformClick()
                                    End Sub), DialogResult.Yes, print(0), print(1))
                      f.btnbatchprint.PerformClick()
                      Ui.Answer(Ui.Act(Sub(b) CType(b, frmintegrate).btnalone.PerformClick()), print(0), print(1), page("3"), page("1"), page("2"))
                      f.btnbatchprint.PerformClick()
                  End Sub)
+        Assert.Equal(80, width) ' the designer stores no column width: the ledger's default shows the column
         Assert.Equal("甲|乙", Session.Execute("SELECT 套打表数据 FROM 模板明细表 WHERE 控件名称='用途'"))
         Dim made = Function() Pdfs().Except(before).Select(Function(p) IO.File.ReadAllText(p, System.Text.Encoding.ASCII)).Where(Function(t) t.TrimEnd().EndsWith("%%EOF")).ToArray()
         Assert.True(Ui.WaitFor(Function() made().Length = 3, 60))
