@@ -1,4 +1,4 @@
-﻿Imports System.IO
+Imports System.IO
 
 Partial Public Class frmnote
     Inherits System.Windows.Forms.Form

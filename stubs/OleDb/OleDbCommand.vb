@@ -105,10 +105,6 @@ Namespace Global.System.Data.OleDb
         Public Overrides Sub Prepare()
         End Sub
 
-        Public Shadows Function CreateParameter() As OleDbParameter
-            Return New OleDbParameter()
-        End Function
-
         Protected Overrides Function CreateDbParameter() As DbParameter
             Return New OleDbParameter()
         End Function

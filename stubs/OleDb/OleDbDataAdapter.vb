@@ -109,18 +109,6 @@ Namespace Global.System.Data.OleDb
             End Set
         End Property
 
-        Public Shadows Function GetInsertCommand() As OleDbCommand
-            Return CType(MyBase.GetInsertCommand(), OleDbCommand)
-        End Function
-
-        Public Shadows Function GetUpdateCommand() As OleDbCommand
-            Return CType(MyBase.GetUpdateCommand(), OleDbCommand)
-        End Function
-
-        Public Shadows Function GetDeleteCommand() As OleDbCommand
-            Return CType(MyBase.GetDeleteCommand(), OleDbCommand)
-        End Function
-
         Protected Overrides Sub ApplyParameterInfo(ByVal parameter As DbParameter, ByVal row As DataRow, ByVal statementType As StatementType, ByVal whereClause As Boolean)
         End Sub
 

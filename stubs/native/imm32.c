@@ -4,7 +4,6 @@
 
 void *ImmGetContext(void *hwnd) { (void)hwnd; return 0; }
 int ImmGetOpenStatus(void *himc) { (void)himc; return 0; }
-int ImmSetOpenStatus(void *himc, int open) { (void)himc; (void)open; return 0; }
 int ImmGetConversionStatus(void *himc, int32_t *conversion, int32_t *sentence)
 {
     (void)himc;

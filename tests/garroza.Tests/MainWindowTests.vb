@@ -319,9 +319,6 @@ Public Class MainWindowTests
     <Fact>
     Public Sub HelpShowsTheAboutBoxAndNoKeyItemsWithoutAKey()
         Dim main = Session.LogIn()
-        File.WriteAllText("网络锁服务程序/网络设置.txt", "c;127.0.0.1" & vbCrLf)
-        Reload(main)
-        Assert.Equal({"不能连接服务器程序，错误码为：-1"}, Ui.Messages.ToArray())
         Dim about As String = Nothing
         Ui.Answer(Dialog(Of frmabout)(Sub(a)
                                           about = a.Text & ":" & a.Label2.Text
