@@ -140,12 +140,12 @@ Public Class frmPrintAdjust
         Try
             Dim objfrmPrintImage As New frmPrintImage
             ' The relative path is resolved against the current working directory.
-            If System.IO.File.Exists("背景图片\EPSON630K(横向).jpg") = False Then
+            If System.IO.File.Exists("背景图片/EPSON630K(横向).jpg") = False Then
                 MsgBox("指定图片不存在！", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
             objfrmPrintImage.Text = "EPSON630K"
-            objfrmPrintImage.BackgroundImage = Image.FromFile("背景图片\EPSON630K(横向).jpg")
+            objfrmPrintImage.BackgroundImage = Image.FromFile("背景图片/EPSON630K(横向).jpg")
             objfrmPrintImage.ShowDialog()
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -155,12 +155,12 @@ Public Class frmPrintAdjust
     Private Sub PictureBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles PictureBox2.Click
         Try
             Dim objfrmPrintImage As New frmPrintImage
-            If System.IO.File.Exists("背景图片\EPSON670K+(横向).jpg") = False Then
+            If System.IO.File.Exists("背景图片/EPSON670K+(横向).jpg") = False Then
                 MsgBox("指定图片不存在！", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
             objfrmPrintImage.Text = "EPSON670K+"
-            objfrmPrintImage.BackgroundImage = Image.FromFile("背景图片\EPSON670K+(横向).jpg")
+            objfrmPrintImage.BackgroundImage = Image.FromFile("背景图片/EPSON670K+(横向).jpg")
             objfrmPrintImage.ShowDialog()
         Catch ex As Exception
             MsgBox(ex.Message)

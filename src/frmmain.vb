@@ -1067,8 +1067,8 @@ Public Class frmmain
                                     mydr1("所属上级") = ds.Tables("票据模板表").Rows(k)("所属上级")
                                     mydr1("票据模板名称") = ds.Tables("票据模板表").Rows(k)("票据模板名称")
                                     ' Only the file name of the background is kept, placed under
-                                    ' 背景图片. For example, "D:\old\a.jpg" becomes "背景图片\a.jpg".
-                                    mydr1("背景图片") = "背景图片\" & Path.GetFileName(ds.Tables("票据模板表").Rows(k)("背景图片"))
+                                    ' 背景图片. For example, "D:\old\a.jpg" becomes "背景图片/a.jpg".
+                                    mydr1("背景图片") = "背景图片/" & Path.GetFileName(ds.Tables("票据模板表").Rows(k)("背景图片"))
                                     mydr1("是否打印背景图片") = False
                                     mydr1("页宽") = ds.Tables("票据模板表").Rows(k)("页宽")
                                     mydr1("页高") = ds.Tables("票据模板表").Rows(k)("页高")

@@ -193,15 +193,20 @@ Public Class MainWindowTests
     Public Sub UpgradeTurnsA66LedgerIntoVersion7()
         Dim main = Session.LogIn()
         MainWindowRulesTests.OldLedger("old.AIS", 6.6)
+        Using b As New Bitmap(100, 30)
+            b.Save("背景图片/a.jpg")
+        End Using
         Ui.Answer(Path.GetFullPath("old.AIS"), Path.GetFullPath("new.AIS"))
         main.升级旧账套ToolStripMenuItem1.PerformClick()
         Assert.StartsWith("升级成功！", Ui.Messages.Single())
         File.Copy("new.AIS", "garroza.AIS", True)
         Assert.Equal(7.0, CDbl(Session.Execute("SELECT 账套版本 FROM 账套信息表")))
-        Assert.Equal("旧支票|背景图片\a.jpg|7|001;002", Session.Execute("SELECT 票据模板名称 || '|' || 背景图片 || '|' || 模板版本 || '|' || 票据号码 FROM 票据模板表"))
+        Assert.Equal("旧支票|背景图片/a.jpg|7|001;002", Session.Execute("SELECT 票据模板名称 || '|' || 背景图片 || '|' || 模板版本 || '|' || 票据号码 FROM 票据模板表"))
         Assert.Equal("张三|", Session.Execute("SELECT group_concat(用户名称 || '|' || 用户密码) FROM 系统登录表"))
         Assert.Equal("日期|2007年1月1日|20|甲|A|B", Session.Execute("SELECT M控件类型 || '|' || MT1 || '|' || MT4 || '|' || 查询表数据 || '|' || 套打表数据 FROM 模板明细表"))
         Assert.Equal("T::银行,F:户名:张|李", Session.Execute("SELECT group_concat(属性 || ':' || 列名 || ':' || 数值) FROM 资料表"))
+        Reload(main, "张三")
+        Assert.Equal(36, main.Myflex.GetCellImage(0, 0).Height)
     End Sub
 
     <Fact>
@@ -294,6 +299,25 @@ Public Class MainWindowTests
         Assert.True(Ui.WaitFor(Function() Directory.Exists(pdfs) AndAlso Directory.GetFiles(pdfs).Length > before, 30))
     End Sub
 
+    ' A click on either legend picture of 打印校准 shows it in its own window.
+    <Fact>
+    Public Sub PrintCalibrationLegendPicturesOpen()
+        Dim main = Session.LogIn()
+        Dim shown As New List(Of String)
+        Dim look = Dialog(Of frmPrintImage)(Sub(i)
+                                                shown.Add(i.Text & ":" & (i.BackgroundImage IsNot Nothing))
+                                                i.Close()
+                                            End Sub)
+        Ui.Answer(Dialog(Of frmPrintAdjust)(Sub(p)
+                                                Raise(p.PictureBox1, "OnClick", EventArgs.Empty)
+                                                Raise(p.PictureBox2, "OnClick", EventArgs.Empty)
+                                                p.Close()
+                                            End Sub), look, look)
+        main.打印校准ToolStripMenuItem.PerformClick()
+        Assert.Equal({"EPSON630K:True", "EPSON670K+:True"}, shown.ToArray())
+        Assert.Empty(Ui.Messages)
+    End Sub
+
     <Fact>
     Public Sub NetworkSettingsWriteTheServerOrACheckedClientAddress()
         Dim main = Session.LogIn()
@@ -332,6 +356,19 @@ Public Class MainWindowTests
         Dim items = main.MenuStrip1.Items.OfType(Of ToolStripMenuItem).SelectMany(Function(m) m.DropDownItems.OfType(Of ToolStripItem))
         Assert.False(items.Single(Function(i) i.Name = "显示用户编号ToolStripMenuItem1").Available)
         Assert.False(items.Single(Function(i) i.Name = "激活加密狗ToolStripMenuItem1").Available)
+    End Sub
+
+    ' 帮助 → 帮助 hands the help file beside the program to the viewer MONO_HELP_VIEWER names.
+    <Fact>
+    Public Sub HelpContentsHandsTheHelpFileToTheViewer()
+        Dim main = Session.LogIn()
+        File.WriteAllText("viewer", "#!/bin/sh" & vbLf & "{ echo ""$1""; head -c 4 ""$1""; } > handed.tmp; mv handed.tmp handed" & vbLf)
+        Diagnostics.Process.Start("chmod", "+x viewer").WaitForExit()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Path.GetFullPath("viewer"))
+        main.目录ToolStripMenuItem.PerformClick()
+        Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Nothing)
+        Assert.True(Ui.WaitFor(Function() File.Exists("handed")))
+        Assert.Equal(Path.GetFullPath("帮助.chm") & vbLf & "ITSF", File.ReadAllText("handed"))
     End Sub
 
     <Fact>
