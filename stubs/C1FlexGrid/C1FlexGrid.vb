@@ -530,9 +530,10 @@ Namespace C1.Win.C1FlexGrid
             ctl.Bounds = New Rectangle(rc.X, rc.Y, Math.Max(rc.Width - 1, 10), Math.Max(rc.Height - 1, 10))
             ctl.Font = ResolveFont(r, c)
             Dim text As String = If(init, If(IsDBNull(Item(r, c)) OrElse Item(r, c) Is Nothing, "", Item(r, c).ToString()))
-            If TypeOf ctl Is ComboBox AndAlso DirectCast(ctl, ComboBox).DropDownStyle = ComboBoxStyle.DropDownList Then
+            If TypeOf ctl Is ComboBox Then
                 Dim cb As ComboBox = DirectCast(ctl, ComboBox)
                 cb.SelectedIndex = cb.FindStringExact(text)
+                If cb.DropDownStyle <> ComboBoxStyle.DropDownList Then cb.Text = text ' the list's index follows the cell: Mono's list click sets the text only when the index changes
             Else
                 ctl.Text = text
             End If

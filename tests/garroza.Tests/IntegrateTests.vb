@@ -18,10 +18,11 @@ Public Class IntegrateTests
             "('测试票','金额','编辑框',80,24,'','自定义格式','','居中','靠左',80,80,3,3,'10|6|10',4)," &
             "('测试票','开票日期','日期',150,24,NULL,'2007年1月1日','yyyy年MM月dd日','__年__月__日','38',100,100,4,4,'2024-01-05|2024-02-10|2024-03-15',5)," &
             "('测试票','号码','编辑框',100,24,'','文本','','居中','靠左',80,80,5,5,'NO00123|NO00124|NO00125',6)," &
-            "('测试票','小写金额','间隔框',200,24,'','金额间隔','5','10','9',80,80,6,6,'1234.5|6|10',7)," &
             "('乙票','付款人','编辑框',120,24,'','文本','','居中','靠左',90,90,0,0,'张|李',1)," &
             "('乙票','合计','编辑框',80,24,'','自定义格式','','居中','靠左',70,70,1,1,'100|200',2)," &
             "('乙票','备注','编辑框',80,24,'','文本','','居中','靠左',70,70,2,2,'x|y',3)")
+        Session.Execute("INSERT INTO 模板明细表(票据模板名称,控件名称,M控件类型,M宽度,M高度,M预置数据,MT1,MT2,MT3,MT4,MT5,MT6,套打表列宽,查询表列宽,套打表位置,查询表位置,查询表数据,TAB) VALUES " &
+            "('测试票','小写金额','间隔框',200,24,'','金额间隔','5','10','9','×','16',80,80,6,6,'1234.5|6|10',7)")
     End Sub
 
     ' Logs in, opens 测试票's bill form as the main window's double-click does, presses its 批量套打 or 票据查询
@@ -152,6 +153,27 @@ Public Class IntegrateTests
                                d.btnok.PerformClick()
                            End Sub, Action(Of Form)))
         Assert.Equal("甲", String.Join(",", g.dv1.Cast(Of DataRowView).Select(Function(v) v(0))))
+    End Sub
+
+    ' A click on an item of the 关系 cell's list (Mono's list) sets the cell, in a second row as in the first.
+    <Fact>
+    Public Sub AClickedListItemSetsTheFilterCell()
+        Dim picked As New List(Of String)
+        Open(True, Sub(f) f.btnsql.PerformClick(),
+             Ui.Act(Sub(f)
+                        Dim d = CType(f, frmFilter), g = d.C1FlexGrid1
+                        AddHandler g.AfterEdit, Sub(s, e) picked.Add(CStr(g(e.Row, e.Col)))
+                        g.Rows.Count = 4
+                        For r = 2 To 3
+                            g.Select(r, 0)
+                            g.StartEditing(r, 0)
+                            d.cmbrelation.DroppedDown = True
+                            Fire(CType(GetType(ComboBox).GetField("listbox_ctrl", Any).GetValue(d.cmbrelation), Control), "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, 5, d.cmbrelation.ItemHeight \ 2 + 1, 0))
+                        Next
+                        d.Close()
+                    End Sub))
+        Assert.Equal({"且", "且"}, picked)
+        Assert.Empty(Ui.Messages)
     End Sub
 
     ' 过滤 and 汇总计算 keep named plans in 方案表: saved in one opening, loaded and deleted in the next.
