@@ -170,9 +170,11 @@ Public Class frmCtlProprety
         End Try
     End Sub
 
-    ' Shown again above the page: Mono leaves an MDI child that is shown again beneath the others.
+    ' Shown again above the page: Mono raises VisibleChanged before it maps the window again, so a
+    ' BringToFront there is lost, and one after it does nothing while the panel is already first
+    ' among the MDI children. Once shown, it is put last, then first, and so raised.
     Private Sub frmCtlProprety_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
-        If Visible Then BringToFront()
+        If Visible Then BeginInvoke(New MethodInvoker(AddressOf SendToBack)) : BeginInvoke(New MethodInvoker(AddressOf BringToFront))
     End Sub
 
     ' Closing the panel only hides it; frmnotesetup shows it again.

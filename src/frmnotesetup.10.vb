@@ -135,7 +135,6 @@ Partial Public Class frmnotesetup
                     Label1.Name = newname()
                     Label1.Location = New Point(addframe.Left, addframe.Top)
                     Label1.Size = New Size(addframe.Width, addframe.Height)
-                    Label1.BackColor = Color.White
                     MDIchild.Controls.Add(Label1)
                     AddHandler Label1.MouseDown, AddressOf MyMouseDown
                     AddHandler Label1.MouseMove, AddressOf MyMouseMove
@@ -148,6 +147,14 @@ Partial Public Class frmnotesetup
                     aaa("MT4") = "靠左"
                     aaa("MC2") = True
                     aaa("MC3") = True
+                    ' The control is given the row's values as addcontrol gives them; the format
+                    ' makes the background transparent, so the new label is made white after it.
+                    Label1.MyCustomFormat = aaa("MT1")
+                    Label1.CustomFormat = aaa("MT2")
+                    Label1.MyTextAlign = aaa("MT3") + aaa("MT4")
+                    Label1.Reducefont = aaa("MC2")
+                    Label1.ClearText = aaa("MC3")
+                    Label1.BackColor = Color.White
 
                 Case "编辑框"
                     Dim Textbox1 As New Mytextbox
@@ -170,6 +177,11 @@ Partial Public Class frmnotesetup
                     aaa("MT2") = "￥###,###,###,##0.00"
                     aaa("MT3") = "居中"
                     aaa("MT4") = "靠左"
+                    Textbox1.MyCustomFormat = aaa("MT1")
+                    Textbox1.CustomFormat = aaa("MT2")
+                    Textbox1.MyTextAlign = aaa("MT3") + aaa("MT4")
+                    Textbox1.Reducefont = aaa("MC3")
+                    Textbox1.ClearText = aaa("MC5")
                 Case "日期"
                     Dim date1 As New Mydate
                     date1.Name = newname()
@@ -201,6 +213,11 @@ Partial Public Class frmnotesetup
                     aaa("MT3") = "__年__月__日"
                     aaa("MT4") = CInt((addframe.Width - 3 * date1.Font.GetHeight()) / 3)
                     aaa("M预置数据") = System.DBNull.Value
+                    date1.Dateformat = aaa("MT1")
+                    date1.CustomFormat = aaa("MT2")
+                    date1.Datelabel = aaa("MT3")
+                    date1.Datelabelprint = aaa("MC2")
+                    date1.DefaultValue = aaa("MC4")
                     aaa("p字符间隔") = Format(aaa("p宽度") / 4, "###.00")
                 Case "金额明细"
                     Dim money1 As New Mymoney
@@ -220,6 +237,10 @@ Partial Public Class frmnotesetup
                     aaa("MT1") = "￥"
                     aaa("MT2") = "15"
                     aaa("MT3") = "11"
+                    money1.moneysign = aaa("MT1")
+                    money1.fixrowsize = aaa("MT2")
+                    money1.digit = aaa("MT3")
+                    money1.fixrowtext = aaa("MC3")
                     aaa("p字符间隔") = Format(aaa("p宽度") / 11, "###.00")
                     ' Moves the print top down to the frame bottom minus half the gap between the
                     ' height and MT2. With top 100, height 25 and MT2 15, that is 100 + 25 - 5 =
@@ -247,6 +268,8 @@ Partial Public Class frmnotesetup
                     aaa("MT4") = "9"
                     aaa("MT5") = "×"
                     aaa("MT6") = "16"
+                    Space1.digit = aaa("MT4")
+                    Space1.MyLabelWidth = aaa("MT6")
                     aaa("p字符间隔") = Format(aaa("p宽度") / 7, "###.00")
                 Case "检查框"
                     Dim Checkbox1 As New Mycheckbox
@@ -298,6 +321,7 @@ Partial Public Class frmnotesetup
                     AddHandler Image1.MouseUp, AddressOf MyMouseUp
 
                     aaa("MT2") = "3"
+                    Image1.SizeMode = CInt(aaa("MT2"))
                     ' This overrides the general print top and uses the plain height ratio.
                     aaa("p顶边距") = Format(addframe.Top / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
 

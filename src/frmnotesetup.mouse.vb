@@ -110,10 +110,11 @@ Partial Public Class frmnotesetup
         Return Cursors.Default
     End Function
 
-    ' Where e lies on the field ctl, when e came from sender (ctl itself or a control inside it).
+    ' Where e lies on the field ctl, when e came from sender (ctl itself or a control inside it): the
+    ' mouse is seen only inside the client area, so the grab zones are measured on it, not on a border.
     Private Function onfield(ByVal ctl As Control, ByVal sender As Object, ByVal e As MouseEventArgs) As EnumMousePointPosition
         Dim pt As Point = ctl.PointToClient(CType(sender, Control).PointToScreen(e.Location))
-        Return MousePointPosition(ctl.Size, New MouseEventArgs(e.Button, e.Clicks, pt.X, pt.Y, e.Delta))
+        Return MousePointPosition(ctl.ClientSize, New MouseEventArgs(e.Button, e.Clicks, pt.X, pt.Y, e.Delta))
     End Function
 
     ''' <summary>

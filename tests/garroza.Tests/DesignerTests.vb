@@ -7,9 +7,9 @@ Imports garroza.My
 Public Class DesignerTests
     Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
-    ' A 支票 template on a 400×200 picture in 背景图片, 200×100 mm, landscape.
-    Private Shared Sub Seed(name As String)
-        Using b As New Bitmap(400, 200)
+    ' A 支票 template on a black 400×200 (or width×width/2) picture in 背景图片, 200×100 mm, landscape.
+    Private Shared Sub Seed(name As String, Optional width As Integer = 400)
+        Using b As New Bitmap(width, width \ 2)
             b.Save(Path.Combine("背景图片", "t.jpg"), Imaging.ImageFormat.Jpeg)
         End Using
         Session.Execute("INSERT INTO 票据模板表(票据种类,票据模板名称,背景图片,页宽,页高,横向,所属上级) VALUES ('支票',?,'背景图片/t.jpg',200,100,1,'P')", name)
@@ -70,6 +70,16 @@ Public Class DesignerTests
         Next
         Assert.Fail(caption)
     End Sub
+
+    ' Whether the screen shows window w, not the black page, along most of the middle of its client area.
+    Private Shared Function OnTop(w As Control) As Boolean
+        Using b As New Bitmap(w.ClientSize.Width, 1)
+            Using g = Graphics.FromImage(b)
+                g.CopyFromScreen(w.PointToScreen(New Point(0, w.ClientSize.Height \ 2)), Point.Empty, b.Size)
+            End Using
+            Return Enumerable.Range(0, b.Width).Count(Function(x) b.GetPixel(x, 0).GetBrightness() > 0.5) > b.Width \ 2
+        End Using
+    End Function
 
     Private Shared Function Shown(d As frmnotesetup, caption As String) As Object
         Dim flex = Panel(d).flex
@@ -195,6 +205,51 @@ Public Class DesignerTests
         d.btnsave.PerformClick()
         Assert.Equal({"保存成功！", "确定删除控件'标签2'吗？", "删除成功！", "保存成功！"}, Ui.Messages)
         Assert.Equal("标签0 30 15 100,标签1 30 55 130", Session.Execute("SELECT group_concat(控件名称||' '||M左边距||' '||M顶边距||' '||M宽度, ',') FROM 模板明细表"))
+        d.Dispose()
+    End Sub
+
+    ' The grab zones lie inside a bordered field, where its mouse events arrive.
+    <Fact>
+    Public Sub ABorderedFieldIsResizedFromItsRightAndBottomEdges()
+        Session.LogIn()
+        Seed("T")
+        Dim d = Open("T")
+        Dim c = Draw(d, d.btnCheck, New Rectangle(10, 10, 100, 40))
+        Drag(c, c.ClientSize.Width - 1, 20, 30, 0)
+        Drag(c, 50, c.ClientSize.Height - 1, 0, 20)
+        Assert.Equal(New Rectangle(10, 10, 130, 60), c.Bounds)
+        d.Dispose()
+    End Sub
+
+    <Fact>
+    Public Sub ThePropertyPanelOpensInFrontAgainAfterASave()
+        Session.LogIn()
+        Seed("T", 2000)
+        Dim d = Open("T")
+        Dim l = Draw(d, d.btnLabel, New Rectangle(10, 10, 100, 20))
+        Drag(l, 5, 5)
+        d.btnconproprety.PerformClick()
+        Assert.True(Ui.WaitFor(Function() OnTop(Panel(d)), 3))
+        d.btnsave.PerformClick()
+        Drag(l, 5, 5)
+        d.btnconproprety.PerformClick()
+        Assert.True(Ui.WaitFor(Function() OnTop(Panel(d)), 3))
+        d.Dispose()
+    End Sub
+
+    ' A new field shows what its row holds, as it does once the template is opened again.
+    <Fact>
+    Public Sub ANewLabelShowsItsPresetDataAndANewMoneyFieldItsHeader()
+        Session.LogIn()
+        Seed("T")
+        Dim d = Open("T")
+        Dim l = Draw(d, d.btnLabel, New Rectangle(10, 10, 100, 20))
+        Dim m = CType(Draw(d, d.btnMoney, New Rectangle(10, 60, 200, 40)), Mymoney)
+        Drag(l, 5, 5)
+        d.btnconproprety.PerformClick()
+        Edit(d, "预置数据", "abc")
+        Assert.Equal("abc", l.Text)
+        Assert.Equal("亿千百十万千百十元角分", String.Concat(Enumerable.Range(0, m.Cols.Count).Select(Function(i) m.Cols(i).Caption)))
         d.Dispose()
     End Sub
 
