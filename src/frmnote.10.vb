@@ -37,9 +37,10 @@ Partial Public Class frmnote
                     Next
                 Next
                 Preview()
-                ' batchcount holds the grid row count only for the Preview call. It is reset to 0
-                ' before the form is refilled for single use.
+                ' batchcount and batchprintmode hold the batch only for the Preview call. Both are
+                ' reset to 0 before the form is refilled for single use.
                 batchcount = 0
+                batchprintmode = 0
                 Filldata(0)
                 新开票ToolStripMenuItem_Click(sender, e)
                 Me.CoverPanel.SendToBack()

@@ -195,7 +195,9 @@ Public Class frmnotereg
             ' The row is matched on its original template ID.
             MyCommand1.Update(DS1.Tables("票据模板表"))
             resultValue = Tpjmb.Rows.Item(0).Item("票据号码")
+            ' haschange is cleared before DialogResult, whose setter raises FormClosing under Mono.
             haschange = False
+            Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

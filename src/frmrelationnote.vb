@@ -166,9 +166,9 @@ Public Class frmrelationnote
                 End If
             Next
 
-            ' With no pairs the cell is Nothing and CStr gives "", so nothing is trimmed.
+            ' With no pairs the cell is Nothing and Len gives 0, so nothing is trimmed.
             ' "a=b;c=d;" becomes "a=b;c=d".
-            If CStr(Myrel.Item(Myrel.Rows.Count - 1, 1)).Length > 0 Then
+            If Len(CStr(Myrel.Item(Myrel.Rows.Count - 1, 1))) > 0 Then
                 Myrel.Item(Myrel.Rows.Count - 1, 1) = CStr(Myrel.Item(Myrel.Rows.Count - 1, 1)).Remove(Len(CStr(Myrel.Item(Myrel.Rows.Count - 1, 1))) - 1, 1)
             End If
 

@@ -280,10 +280,12 @@ Namespace C1.Win.C1Input
             btnClear.Text = Calendar.UIStrings.Caption("&Clear")
             btnToday.Text = Calendar.UIStrings.Caption("&Today")
             Dim sz As Size = cal.PreferredSize
+            ' Mono draws no caption in a button too low for its text: the buttons take the height of the drop-down's font.
+            Dim bh As Integer = TextRenderer.MeasureText(btnToday.Text, Popup.Font).Height + 10
             cal.SetBounds(0, 0, sz.Width, sz.Height)
-            btnToday.SetBounds(2, sz.Height + 2, sz.Width \ 2 - 4, 24)
-            btnClear.SetBounds(sz.Width \ 2 + 2, sz.Height + 2, sz.Width \ 2 - 4, 24)
-            host.Size = New Size(sz.Width, sz.Height + 28)
+            btnToday.SetBounds(2, sz.Height + 2, sz.Width \ 2 - 4, bh)
+            btnClear.SetBounds(sz.Width \ 2 + 2, sz.Height + 2, sz.Width \ 2 - 4, bh)
+            host.Size = New Size(sz.Width, sz.Height + bh + 4)
             Dim o As Control = Me
             ' A hidden editor opens its calendar under its visible parent.
             If Not o.Visible AndAlso o.Parent IsNot Nothing Then o = o.Parent

@@ -142,9 +142,9 @@ Public Class BillFormTests
     End Sub
 
     ' 批量套打: two rows typed into the batch grid and kept on 连续套打's question print as one document of two pages;
-    ' 单页套打 then asks for each page by its number and refuses one past the last.
+    ' 单页套打 then asks for each page by its number and refuses one past the last; after it the bill prints as itself.
     <Fact>
-    Public Sub BatchRowsPrintAsOneDocumentOrPageByPage()
+    Public Sub BatchRowsPrintAsOneDocumentOrPageByPageAndThenTheBillAsItself()
         Dim before = Pdfs(), width = 0
         Dim print = {Ui.Act(Sub(p) CType(p, frmPreview).c1pBtnFilePrint1.PerformClick()), Ui.Act(Sub(d) d.DialogResult = DialogResult.OK)}
         Dim page = Function(n As String) Ui.Act(Sub(b)
@@ -162,13 +162,35 @@ Public Class BillFormTests
                      f.btnbatchprint.PerformClick()
                      Ui.Answer(Ui.Act(Sub(b) CType(b, frmintegrate).btnalone.PerformClick()), print(0), print(1), page("3"), page("1"), page("2"))
                      f.btnbatchprint.PerformClick()
+                     Type(f, "用途", "租金")
+                     Ui.Answer(DialogResult.OK, DialogResult.OK, DialogResult.Cancel) ' the preview, the print dialog; a page number asked for is cancelled
+                     f.btnPreview.PerformClick()
                  End Sub)
         Assert.Equal(80, width) ' the designer stores no column width: the ledger's default shows the column
         Assert.Equal("甲|乙", Session.Execute("SELECT 套打表数据 FROM 模板明细表 WHERE 控件名称='用途'"))
         Dim made = Function() Pdfs().Except(before).Select(Function(p) IO.File.ReadAllText(p, System.Text.Encoding.ASCII)).Where(Function(t) t.TrimEnd().EndsWith("%%EOF")).ToArray()
-        Assert.True(Ui.WaitFor(Function() made().Length = 3, 60))
-        Assert.Equal({1, 1, 2}, made().Select(Function(t) System.Text.RegularExpressions.Regex.Matches(t, "/Type\s*/Page(?!s)").Count).OrderBy(Function(n) n))
+        Assert.True(Ui.WaitFor(Function() made().Length = 4, 60))
+        Assert.Equal({1, 1, 1, 2}, made().Select(Function(t) System.Text.RegularExpressions.Regex.Matches(t, "/Type\s*/Page(?!s)").Count).OrderBy(Function(n) n))
         Assert.Contains("输入的页码不存在，请重新输入！", Ui.Messages)
+    End Sub
+
+    ' The date field's calendar shows the captions of its 今天 and 清除 buttons: dark pixels inside each button.
+    <Fact>
+    Public Sub TheDateCalendarShowsItsButtonCaptions()
+        Dim shown As New List(Of String)
+        OpenBill(Sub(f)
+                     Dim d = CType(Field(f, "出票日期"), Mydate)
+                     Fire(d.C1FlexGrid1, "OnClick")
+                     Dim popup = CType(d.C1DateEdit1.GetType().GetProperty("Popup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d.C1DateEdit1), ToolStripDropDown)
+                     For Each b In CType(popup.Items(0), ToolStripControlHost).Control.Controls.OfType(Of Button)()
+                         Using bmp As New Bitmap(b.Width, b.Height)
+                             b.DrawToBitmap(bmp, New Rectangle(Point.Empty, b.Size))
+                             If Enumerable.Range(4, b.Width - 8).Any(Function(x) Enumerable.Range(4, b.Height - 8).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)) Then shown.Add(b.Text)
+                         End Using
+                     Next
+                     popup.Close()
+                 End Sub)
+        Assert.Equal({"今天", "清除"}, shown)
     End Sub
 
     Private Shared Function Stored(name As String) As String

@@ -28,6 +28,12 @@ Partial Public Class BillFormTests
                      listed = no.Addrowdata
                      no.C1Combo1.Text = "A0100"
                      f.btnsave.PerformClick()
+                     Ui.Answer(Ui.Act(Sub(r)
+                                       Dim g = CType(r, frmnotereg)
+                                       g.Txtbegin.Text = "7" : g.btnAdd.PerformClick()
+                                       g.Close()
+                                   End Sub), DialogResult.No)
+                     f.btnNotereg.PerformClick()
                  End Sub, Nothing, {
                  CType(Sub(r As Form)
                            Dim g = CType(r, frmnotereg)
@@ -38,6 +44,7 @@ Partial Public Class BillFormTests
         Assert.Equal("NO001;NO002;NO003;A0098;A0099;A0100", listed)
         Assert.Equal("NO001;NO002;NO003;A0098;A0099", Ledger("SELECT 票据号码 FROM 票据模板表"))
         Assert.Equal("A0100", Ledger("SELECT 查询表数据 FROM 模板明细表 WHERE 控件名称='号码'"))
+        Assert.Equal(1, Ui.Messages.Where(Function(m) m = "是否保存对号码登记的更改?").Count()) ' on closing the window, not on 确定
     End Sub
 
     <Fact>
@@ -88,6 +95,19 @@ Partial Public Class BillFormTests
                        End Sub, Action(Of Form))})
         Assert.Equal("收款人=收款单位;金额=总额", Ledger("SELECT 关联字段 FROM 票据模板表 WHERE 票据模板名称='测试票据'"))
         Assert.Equal({"目标票据", "乙公司", "222", "36.00"}, {shown, payee, account, total})
+    End Sub
+
+    <Fact>
+    Public Sub ARelationWithNoFieldPairsIsCreated()
+        OpenBill(Sub(f) f.编辑关系ToolStripMenuItem.PerformClick(), Nothing, {
+                 Ui.Act(Sub(r)
+                            Dim g = CType(r, frmrelationnote)
+                            g.cmbrelation.Text = "目标票据"
+                            g.btncreate.PerformClick()
+                            g.btnok.PerformClick()
+                        End Sub)})
+        Assert.Equal("目标票据", Ledger("SELECT 关联票据 FROM 票据模板表 WHERE 票据模板名称='测试票据'"))
+        Assert.Empty(Ui.Messages)
     End Sub
 
     <Fact>
