@@ -174,7 +174,10 @@ Public Class frmCtlProprety
     ' BringToFront there is lost, and one after it does nothing while the panel is already first
     ' among the MDI children. Once shown, it is put last, then first, and so raised.
     Private Sub frmCtlProprety_VisibleChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
-        If Visible Then BeginInvoke(New MethodInvoker(AddressOf SendToBack)) : BeginInvoke(New MethodInvoker(AddressOf BringToFront))
+        If Visible Then
+            BeginInvoke(New MethodInvoker(AddressOf SendToBack))
+            BeginInvoke(New MethodInvoker(AddressOf BringToFront))
+        End If
     End Sub
 
     ' Closing the panel only hides it; frmnotesetup shows it again.

@@ -9,7 +9,6 @@ Namespace Global.System.Data.OleDb
         Inherits DbDataAdapter
 
         Public Event RowUpdating As EventHandler(Of RowUpdatingEventArgs)
-        Public Event RowUpdated As EventHandler(Of RowUpdatedEventArgs)
 
         Public Sub New()
         End Sub
@@ -65,7 +64,6 @@ Namespace Global.System.Data.OleDb
         Protected Overrides Sub OnRowUpdated(ByVal value As RowUpdatedEventArgs)
             If value.StatementType = StatementType.Insert AndAlso value.Status = UpdateStatus.Continue AndAlso
                value.RecordsAffected > 0 AndAlso value.Row IsNot Nothing Then SetNewId(value)
-            RaiseEvent RowUpdated(Me, value)
         End Sub
 
         Private Sub SetNewId(ByVal e As RowUpdatedEventArgs)
