@@ -56,6 +56,9 @@ Namespace C1.Win.C1Input
         Inherits Button
         Public Sub New()
             SetStyle(ControlStyles.Selectable, False)
+            ' Mono draws a button's text only where the client area less its border fits a line of it: the
+            ' small buttons beside a field get that room back, so their ▼ or ... shows.
+            Padding = New Padding(-6)
         End Sub
     End Class
 
@@ -171,7 +174,6 @@ Namespace C1.Win.C1Input
             btn.Cursor = Cursors.Default
             btn.BackColor = SystemColors.Control
             btn.ForeColor = SystemColors.ControlText
-            btn.Padding = Padding.Empty
             btn.Visible = False
             Controls.Add(btn)
             Popup.AutoClose = True

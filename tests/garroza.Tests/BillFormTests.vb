@@ -174,23 +174,30 @@ Public Class BillFormTests
         Assert.Contains("输入的页码不存在，请重新输入！", Ui.Messages)
     End Sub
 
-    ' The date field's calendar shows the captions of its 今天 and 清除 buttons: dark pixels inside each button.
+    ' The small buttons beside the 自定义格式 date field and the 下拉框 show their ▼, and the date's opens the
+    ' calendar, which shows the captions of its 今天 and 清除 buttons: dark pixels inside each button.
     <Fact>
-    Public Sub TheDateCalendarShowsItsButtonCaptions()
+    Public Sub TheFieldButtonsAndTheDateCalendarShowTheirCaptions()
         Dim shown As New List(Of String)
+        Dim look = Sub(b As Button)
+                       Using bmp As New Bitmap(b.Width, b.Height)
+                           b.DrawToBitmap(bmp, New Rectangle(Point.Empty, b.Size))
+                           If Enumerable.Range(4, b.Width - 8).Any(Function(x) Enumerable.Range(4, b.Height - 8).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)) Then shown.Add(b.Text)
+                       End Using
+                   End Sub
         OpenBill(Sub(f)
                      Dim d = CType(Field(f, "出票日期"), Mydate)
-                     Fire(d.C1FlexGrid1, "OnClick")
+                     look(CType(Field(f, "号码"), Mycombo).C1Combo1.Controls.OfType(Of Button)().Single())
+                     Dim b = d.C1DateEdit1.Controls.OfType(Of Button)().Single()
+                     look(b)
+                     Fire(b, "OnClick")
                      Dim popup = CType(d.C1DateEdit1.GetType().GetProperty("Popup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d.C1DateEdit1), ToolStripDropDown)
-                     For Each b In CType(popup.Items(0), ToolStripControlHost).Control.Controls.OfType(Of Button)()
-                         Using bmp As New Bitmap(b.Width, b.Height)
-                             b.DrawToBitmap(bmp, New Rectangle(Point.Empty, b.Size))
-                             If Enumerable.Range(4, b.Width - 8).Any(Function(x) Enumerable.Range(4, b.Height - 8).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)) Then shown.Add(b.Text)
-                         End Using
+                     For Each c In CType(popup.Items(0), ToolStripControlHost).Control.Controls.OfType(Of Button)()
+                         look(c)
                      Next
                      popup.Close()
-                 End Sub)
-        Assert.Equal({"今天", "清除"}, shown)
+                 End Sub, "UPDATE 模板明细表 SET MT1='自定义格式' WHERE 控件名称='出票日期'")
+        Assert.Equal({"▼", "▼", "今天", "清除"}, shown)
     End Sub
 
     Private Shared Function Stored(name As String) As String
