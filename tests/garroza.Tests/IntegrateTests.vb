@@ -272,6 +272,22 @@ Public Class IntegrateTests
         Assert.Equal("1234.5,6,10,,200", Rows(g.C1FlexGrid1, 3))
     End Sub
 
+    ' 计算器 starts the calculator (the CALC.EXE stand-in beside the program hands on to xcalc) and shows no message.
+    ' Mono names a process it started by its full path.
+    <Fact>
+    Public Sub TheCalculatorIsStarted()
+        Dim calcs = Function() Process.GetProcesses().Where(Function(p) Path.GetFileName(p.ProcessName) = "xcalc").Select(Function(p) p.Id).ToList()
+        Dim before = calcs()
+        Open(True, Sub(f) f.计算器ToolStripMenuItem.PerformClick())
+        Dim started As New List(Of Integer)
+        Assert.True(Ui.WaitFor(Function()
+                                   started = calcs().Except(before).ToList()
+                                   Return started.Count = 1
+                               End Function, 5))
+        Process.GetProcessById(started(0)).Kill()
+        Assert.Empty(Ui.Messages)
+    End Sub
+
     <Fact>
     Public Sub ExportedRowsAreImportedBack()
         Dim file = Path.GetFullPath("bills.xls")
@@ -329,12 +345,5 @@ Public Class IntegrateTests
                                                   p.Close()
                                               End Sub, Action(Of Form)))
         Assert.True(pages(0).Width > pages(0).Height, pages(0).ToString())
-    End Sub
-
-    <Fact>
-    Public Sub TheCalculatorIsStartedOrItsAbsenceSaid()
-        Open(True, Sub(f) f.计算器ToolStripMenuItem.PerformClick())
-        Dim onPath = (If(Environment.GetEnvironmentVariable("PATH"), "")).Split(Path.PathSeparator).Any(Function(d) IO.File.Exists(Path.Combine(d, "CALC.EXE")))
-        Assert.Equal(Not onPath, Ui.Messages.Contains("File not found."))
     End Sub
 End Class

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ' Test helper: a temporary folder laid out as the program's own (a ledger made from src/garroza.sql,
-' 网络锁服务程序, 背景图片, 帮助.chm), made the current folder, since the program reads its files from there.
+' 网络锁服务程序, 背景图片, 帮助.chm, CALC.EXE), made the current folder, since the program reads its files from there.
 Public Class Ledger
     Public Shared Function Make() As String
         Dim bin = AppDomain.CurrentDomain.BaseDirectory
@@ -12,7 +12,9 @@ Public Class Ledger
                 File.Copy(f, Path.Combine(dir, folder, Path.GetFileName(f)))
             Next
         Next
-        File.Copy(Path.Combine(bin, "帮助.chm"), Path.Combine(dir, "帮助.chm"))
+        For Each f In {"帮助.chm", "CALC.EXE"}
+            File.Copy(Path.Combine(bin, f), Path.Combine(dir, f))
+        Next
         Using con As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.Combine(dir, "garroza.AIS"))
             con.Open()
             Using cmd = con.CreateCommand()
