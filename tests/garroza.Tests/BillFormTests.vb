@@ -174,30 +174,47 @@ Public Class BillFormTests
         Assert.Contains("输入的页码不存在，请重新输入！", Ui.Messages)
     End Sub
 
-    ' The small buttons beside the 自定义格式 date field and the 下拉框 show their ▼, and the date's opens the
-    ' calendar, which shows the captions of its 今天 and 清除 buttons: dark pixels inside each button.
+    ' A button shows its caption: dark pixels inside it.
+    Private Shared Function ShowsCaption(b As Button) As Boolean
+        Using bmp As New Bitmap(b.Width, b.Height)
+            b.DrawToBitmap(bmp, New Rectangle(Point.Empty, b.Size))
+            Return Enumerable.Range(4, b.Width - 8).Any(Function(x) Enumerable.Range(4, b.Height - 8).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3))
+        End Using
+    End Function
+    Private Shared Function Popup(d As Mydate) As ToolStripDropDown
+        Return CType(d.C1DateEdit1.GetType().GetProperty("Popup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d.C1DateEdit1), ToolStripDropDown)
+    End Function
+
+    ' A click on the date field opens its calendar, which shows the captions of its 今天 and 清除 buttons.
     <Fact>
-    Public Sub TheFieldButtonsAndTheDateCalendarShowTheirCaptions()
+    Public Sub TheDateCalendarShowsItsButtonCaptions()
         Dim shown As New List(Of String)
-        Dim look = Sub(b As Button)
-                       Using bmp As New Bitmap(b.Width, b.Height)
-                           b.DrawToBitmap(bmp, New Rectangle(Point.Empty, b.Size))
-                           If Enumerable.Range(4, b.Width - 8).Any(Function(x) Enumerable.Range(4, b.Height - 8).Any(Function(y) bmp.GetPixel(x, y).GetBrightness() < 0.3)) Then shown.Add(b.Text)
-                       End Using
-                   End Sub
         OpenBill(Sub(f)
                      Dim d = CType(Field(f, "出票日期"), Mydate)
-                     look(CType(Field(f, "号码"), Mycombo).C1Combo1.Controls.OfType(Of Button)().Single())
-                     Dim b = d.C1DateEdit1.Controls.OfType(Of Button)().Single()
-                     look(b)
-                     Fire(b, "OnClick")
-                     Dim popup = CType(d.C1DateEdit1.GetType().GetProperty("Popup", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(d.C1DateEdit1), ToolStripDropDown)
-                     For Each c In CType(popup.Items(0), ToolStripControlHost).Control.Controls.OfType(Of Button)()
-                         look(c)
+                     Fire(d.C1FlexGrid1, "OnClick")
+                     For Each b In CType(Popup(d).Items(0), ToolStripControlHost).Control.Controls.OfType(Of Button)()
+                         If ShowsCaption(b) Then shown.Add(b.Text)
                      Next
-                     popup.Close()
+                     Popup(d).Close()
+                 End Sub)
+        Assert.Equal({"今天", "清除"}, shown)
+    End Sub
+
+    ' The small buttons beside a 下拉框 and a 自定义格式 date field show their ▼, and the date's opens the calendar.
+    <Fact>
+    Public Sub TheFieldButtonsShowTheirCaptions()
+        Dim shown As New List(Of String), opened = False
+        OpenBill(Sub(f)
+                     Dim d = CType(Field(f, "出票日期"), Mydate)
+                     For Each b In New Control() {CType(Field(f, "号码"), Mycombo).C1Combo1, d.C1DateEdit1}.Select(Function(c) c.Controls.OfType(Of Button)().Single())
+                         If ShowsCaption(b) Then shown.Add(b.Text)
+                         Fire(b, "OnClick")
+                     Next
+                     opened = Popup(d).Visible
+                     Popup(d).Close()
                  End Sub, "UPDATE 模板明细表 SET MT1='自定义格式' WHERE 控件名称='出票日期'")
-        Assert.Equal({"▼", "▼", "今天", "清除"}, shown)
+        Assert.Equal({"▼", "▼"}, shown)
+        Assert.True(opened)
     End Sub
 
     Private Shared Function Stored(name As String) As String
