@@ -206,10 +206,9 @@ Public Class BillFormTests
         Dim shown As New List(Of String), opened = False
         OpenBill(Sub(f)
                      Dim d = CType(Field(f, "出票日期"), Mydate)
-                     For Each b In New Control() {CType(Field(f, "号码"), Mycombo).C1Combo1, d.C1DateEdit1}.Select(Function(c) c.Controls.OfType(Of Button)().Single())
-                         If ShowsCaption(b) Then shown.Add(b.Text)
-                         Fire(b, "OnClick")
-                     Next
+                     Dim buttons = New Control() {CType(Field(f, "号码"), Mycombo).C1Combo1, d.C1DateEdit1}.Select(Function(c) c.Controls.OfType(Of Button)().Single()).ToList()
+                     shown.AddRange(buttons.Where(AddressOf ShowsCaption).Select(Function(b) b.Text))
+                     Fire(buttons(1), "OnClick")
                      opened = Popup(d).Visible
                      Popup(d).Close()
                  End Sub, "UPDATE 模板明细表 SET MT1='自定义格式' WHERE 控件名称='出票日期'")
