@@ -36,7 +36,7 @@ Partial Public Class frmnotesetup
             Tmbmx.ExpressConnection.Update()
             Tmbmx.ExpressConnection.Fill()
         Catch ex As Exception
-            MsgBox(ex.Message)
+            Throw
         End Try
     End Sub
 

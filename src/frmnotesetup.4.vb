@@ -115,6 +115,7 @@ Partial Public Class frmnotesetup
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            e.Cancel = True
         End Try
     End Sub
 
