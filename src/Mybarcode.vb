@@ -50,7 +50,8 @@ Public Class Mybarcode
                     Data = Value.Substring(0, Value.IndexOf("-"))
                     Me.DataExtension = Value.Substring(Value.IndexOf("-"), Len(Value) - (Value.IndexOf("-")))
                 Else
-                    ''如果不是数值型，但不包括' - '字符，暂不处理
+                    ''如果不是数值型，但不包括' - '字符，只清除附加码
+                    Me.DataExtension = ""
                 End If
             End If
         End Set
