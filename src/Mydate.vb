@@ -169,11 +169,11 @@ Public Class Mydate
             ' Value columns other than column 0 take ItemWidth, and column 0 gets whatever width
             ' is left. For example, with Width 177, FontHeight 12, six columns and ItemWidth 40:
             ' 177 − 12×6/2 − (6−2)/2×40 = 177 − 36 − 80 = 61.
-            For i As Int16 = Me.C1FlexGrid1.Cols.Count - 2 To 0 Step -2
+            For i As Int16 = ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * 2 To 0 Step -2
                 If i <> 0 Then
                     Me.C1FlexGrid1.Cols(i).Width = ItemWidth
                 Else
-                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - (Me.FontHeight * Me.C1FlexGrid1.Cols.Count) / 2 - (Me.C1FlexGrid1.Cols.Count - 2) / 2 * ItemWidth
+                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - Me.FontHeight * (Me.C1FlexGrid1.Cols.Count \ 2) - ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * ItemWidth
                 End If
             Next
         End Set
@@ -231,11 +231,11 @@ Public Class Mydate
         End Get
         Set(ByVal value As String)
             Myitemwidth = value
-            For i As Int16 = Me.C1FlexGrid1.Cols.Count - 2 To 0 Step -2
+            For i As Int16 = ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * 2 To 0 Step -2
                 If i <> 0 Then
                     Me.C1FlexGrid1.Cols(i).Width = ItemWidth
                 Else
-                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - (Me.FontHeight * Me.C1FlexGrid1.Cols.Count) / 2 - (Me.C1FlexGrid1.Cols.Count - 2) / 2 * ItemWidth
+                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - Me.FontHeight * (Me.C1FlexGrid1.Cols.Count \ 2) - ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * ItemWidth
                 End If
             Next
         End Set
@@ -419,11 +419,11 @@ Public Class Mydate
                 Me.C1FlexGrid1.Cols(i).Width = Me.FontHeight
                 Me.C1FlexGrid1.Cols(i - 1).StyleFixedNew.BackColor = Color.White
             Next
-            For i As Int16 = Me.C1FlexGrid1.Cols.Count - 2 To 0 Step -2
+            For i As Int16 = ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * 2 To 0 Step -2
                 If i <> 0 Then
                     Me.C1FlexGrid1.Cols(i).Width = ItemWidth
                 Else
-                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - (Me.FontHeight * Me.C1FlexGrid1.Cols.Count) / 2 - (Me.C1FlexGrid1.Cols.Count - 2) / 2 * ItemWidth
+                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - Me.FontHeight * (Me.C1FlexGrid1.Cols.Count \ 2) - ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * ItemWidth
                 End If
             Next
         End Set
@@ -474,11 +474,11 @@ Public Class Mydate
                 Me.C1FlexGrid1.Cols(i).Width = Me.FontHeight
                 Me.C1FlexGrid1.Cols(i - 1).StyleFixedNew.BackColor = Color.White
             Next
-            For i As Int16 = Me.C1FlexGrid1.Cols.Count - 2 To 0 Step -2
+            For i As Int16 = ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * 2 To 0 Step -2
                 If i <> 0 Then
                     Me.C1FlexGrid1.Cols(i).Width = ItemWidth
                 Else
-                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - (Me.FontHeight * Me.C1FlexGrid1.Cols.Count) / 2 - (Me.C1FlexGrid1.Cols.Count - 2) / 2 * ItemWidth
+                    Me.C1FlexGrid1.Cols(i).Width = Me.Width - Me.FontHeight * (Me.C1FlexGrid1.Cols.Count \ 2) - ((Me.C1FlexGrid1.Cols.Count - 1) \ 2) * ItemWidth
                 End If
             Next
         Catch ex As Exception
@@ -585,9 +585,9 @@ Public Class Mydate
                         End Select
                         Me.C1FlexGrid1(0, 2) = m
                     Case "零壹月零壹日"
-                        ' This branch also forces four columns, so the month-day cells exist even
-                        ' if the layout was not rebuilt.
-                        Me.C1FlexGrid1.Cols.Count = 4
+                        ' This branch also sets the month-day column count for the current label,
+                        ' so the month-day cells exist even if the layout was not rebuilt.
+                        Me.C1FlexGrid1.Cols.Count = IIf(Datelabel = "__年__月__日", 4, 3)
                         Dim m, d As String
                         Dim szn As String = "零壹贰叁肆伍陆柒捌玖"
                         m = CType(Me.C1DateEdit1.Value, Date).Month
