@@ -216,8 +216,11 @@ Public Class Mycombo
                 ' whose text, measured by the auto-sized Label1, is no wider than the control. For
                 ' example, starting at 9 with a fit at 7.5 takes 16 tries. If nothing fits, the
                 ' box keeps oldFont.
+                Dim lastFont As Font = Nothing
                 For ff As Single = oldFont.Size To 0.1 Step -0.1
                     Me.Label1.Font = New Font(Me.Font.Name, ff, Me.Font.Style)
+                    If lastFont IsNot Nothing Then lastFont.Dispose()
+                    lastFont = Me.Label1.Font
                     If Me.Label1.Width <= Me.Width Then
                         Me.Mytextbox1.Font = Me.Label1.Font
                         Exit For

@@ -284,7 +284,7 @@ Public Class Mylabel
                 If MyTxt(i) <> "零" Then
                     MyTxt(i) = MyTxt(i) + z.Substring(i, 1) '将数与单位相接
                 End If
-                ' A zero in the 元 or 万 slot still needs its unit when higher digits exist.
+                ' A zero in the 元, 万 or 亿 slot still needs its unit when higher digits exist.
                 If Len(Mystr) > 3 And MyTxt(9) = "零" Then MyTxt(9) = "元"
                 If Len(Mystr) > 7 And MyTxt(5) = "零" Then MyTxt(5) = "万"
                 If Len(Mystr) > 11 And MyTxt(1) = "零" Then MyTxt(1) = "亿"
@@ -329,17 +329,23 @@ Public Class Mylabel
                 x.AutoSize = True
                 x.Visible = False
                 Me.Controls.Add(x)
+                Dim lastFont As Font = Nothing
                 ' Steps down 0.1 point at a time, e.g. 12.0, 11.9 and so on, until the width fits.
                 ' Height is not checked. If nothing fits, the font stays at oldFont.
                 For j As Single = oldFont.Size To 1 Step -0.1F
 
-                    x.Font = New Font(Me.Font.Name, j, Me.Font.Style)
+                    Dim f As New Font(Me.Font.Name, j, Me.Font.Style)
+                    x.Font = f
+                    If Not lastFont Is Nothing Then lastFont.Dispose()
+                    lastFont = f
                     If x.Width <= Me.Width Then
                         Me.Font = x.Font
-                        Me.Controls.Remove(x)
                         Exit For
                     End If
                 Next
+                Me.Controls.Remove(x)
+                x.Dispose()
+                If Not lastFont Is Nothing AndAlso Not lastFont Is Me.Font Then lastFont.Dispose()
             End If
 
         Catch ex As Exception
