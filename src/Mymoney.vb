@@ -110,6 +110,7 @@ Public Class Mymoney
             Me.Cols.MaxSize = (Me.Size.Width - 1) / digit
             Me.Cols.MinSize = (Me.Size.Width - 1) / digit
             Me.Rows(1).Height = Me.Size.Height - fixsize - 1
+            Me.value = Me.value
             Dim a As String = "十亿千百十万千百十元角分"
             Dim i As Short
             For i = 0 To d - 1
@@ -240,6 +241,7 @@ Public Class Mymoney
 
     Private Sub Mymoney_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.LostFocus
         Try
+            Timer1.Enabled = False
             If quota = 0 And myReadOnly = False Then
                 Dim sum As String = ""
                 Dim i As Short
