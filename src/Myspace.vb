@@ -349,6 +349,7 @@ Public Class Myspace
             Return v
         End Get
         Set(ByVal Value As String)
+            If Spacestyle = "金额间隔" And Value <> "" AndAlso Math.Round(CDbl(Value) / 10 ^ (10 - lowdigit), MidpointRounding.AwayFromZero).ToString("0").Length > Me.Cols.Count / 2 Then Throw New ArgumentOutOfRangeException("Value")
             v = Value
             ' Only fills cells. The column count must already match the current layout.
             If Spacestyle = "金额间隔" Then
@@ -356,7 +357,7 @@ Public Class Myspace
                     ' Scales the amount so the last cell is the lowest unit. With lowdigit 12,
                     ' "123.45" / 10^-2 = 12345, padded to 7 cells as "  12345". lowdigit 11 would
                     ' end at 角 and lowdigit 10 at 元.
-                    Dim strCap As String = CStr(CDbl(Value) / 10 ^ (10 - lowdigit)).PadLeft(Me.Cols.Count / 2, " ")
+                    Dim strCap As String = Math.Round(CDbl(Value) / 10 ^ (10 - lowdigit), MidpointRounding.AwayFromZero).ToString("0").PadLeft(Me.Cols.Count / 2, " ")
                     ' This local s hides the Spacestyle field for the rest of the block.
                     Dim s As String = MyprefixLabel
                     Me.Text = ""
@@ -412,8 +413,8 @@ Public Class Myspace
             If MyReadOnly = False Then
                 If Spacestyle = "金额间隔" Then
                     If Not Value = "" Then
-                        ' Padding positions stay as space cells. They are read back in LostFocus.
-                        Dim strCap As String = CStr(CDbl(Value) / 10 ^ (10 - lowdigit)).PadLeft(Me.Cols.Count / 2, " ")
+                        ' Padding positions become zero cells. They are read back in LostFocus.
+                        Dim strCap As String = Math.Round(CDbl(Value) / 10 ^ (10 - lowdigit), MidpointRounding.AwayFromZero).ToString("0").PadLeft(Me.Cols.Count / 2, "0"c)
                         For i As Short = 0 To Me.Cols.Count - 1 Step 2
                             Me.Item(0, i) = strCap.Substring(i / 2, 1)
                         Next
@@ -473,11 +474,13 @@ Public Class Myspace
                     End If
                 Else
                     ' Any character is accepted in text mode.
-                    Me.Item(0, Me.Col) = e.KeyChar
-                    ' In text mode the last column is a digit cell, so the step of 2 skips one
-                    ' separator.
-                    If Me.Col < Me.Cols.Count - 1 Then
-                        Me.Col += 2
+                    If Me.Col / 2 = Me.Col \ 2 Then
+                        Me.Item(0, Me.Col) = e.KeyChar
+                        ' In text mode the last column is a digit cell, so the step of 2 skips one
+                        ' separator.
+                        If Me.Col < Me.Cols.Count - 1 Then
+                            Me.Col += 2
+                        End If
                     End If
                 End If
 
@@ -497,7 +500,7 @@ Public Class Myspace
                         cap = cap + Me.Item(0, i)
                     Next
                     ' A zero amount clears Value instead of storing 0.00.
-                    If CInt(cap) > 0 Then
+                    If CDbl(cap) > 0 Then
                         ' Reverses the scaling in the Value setter. "0012345" with lowdigit 12
                         ' gives 123.45, formatted as "123.45". Assigning Value redraws the
                         ' capitals.

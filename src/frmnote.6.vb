@@ -151,7 +151,6 @@ Partial Public Class frmnote
                     Myspace1.Size = New Size(Tmbmx.Rows(i).Item("M宽度"), Tmbmx.Rows(i).Item("M高度"))
                     Myspace1.Font = Fontpreview(Tmbmx.Rows(i).Item("M字体"))
                     Myspace1.Spacestyle = Tmbmx.Rows(i).Item("MT1")
-                    Myspace1.Value = Tmbmx.Rows(i).Item("M预置数据")
                     Myspace1.digit = Tmbmx.Rows(i).Item("MT4")
                     Myspace1.highdigit = Tmbmx.Rows(i).Item("MT2")
                     Myspace1.lowdigit = Tmbmx.Rows(i).Item("MT3") + 2
@@ -162,6 +161,7 @@ Partial Public Class frmnote
                     Myspace1.TabIndex = Tmbmx.Rows(i).Item("TAB")
 
                     BackPanel.Controls.Add(Myspace1)
+                    Myspace1.Value = Tmbmx.Rows(i).Item("M预置数据")
 
                     AddHandler Myspace1.TextChanged, AddressOf myValueChanged
                     AddHandler Myspace1.MouseDown, AddressOf MyMouseDown
