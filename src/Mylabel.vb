@@ -6,6 +6,7 @@ Public Class Mylabel
     ''' measured from it rather than from the last shrunk size.
     ''' </summary>
     Friend oldFont As System.Drawing.Font = Me.Font
+    Private shrinking As Boolean
 
     Dim Tlign As String
     Dim CText As Boolean
@@ -305,15 +306,20 @@ Public Class Mylabel
 
 
         Catch ex As Exception
-
+            MsgBox(ex.Message)
         End Try
     End Function
 
+    Private Sub Mylabel_FontChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FontChanged
+        If Not shrinking Then oldFont = Me.Font
+    End Sub
+
     Private Sub Mylabel_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         Try
-            ' The text is cleared on every resize and only comes back on the next value change.
+            ' The text is rebuilt from Value for the new size.
             Me.AutoSize = False
             Me.Text() = ""
+            Call Mylabel_ValueChanged(sender, e)
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -339,7 +345,9 @@ Public Class Mylabel
                     If Not lastFont Is Nothing Then lastFont.Dispose()
                     lastFont = f
                     If x.Width <= Me.Width Then
+                        shrinking = True
                         Me.Font = x.Font
+                        shrinking = False
                         Exit For
                     End If
                 Next

@@ -6,10 +6,11 @@ Imports C1.Win.C1FlexGrid
 Public Class Mytextbox
 
     ''' <summary>
-    ''' This captures the font at construction and is the size every reset and shrink starts
+    ''' This holds the font set on the control and is the size every reset and shrink starts
     ''' from.
     ''' </summary>
     Friend oldFont As Font = Me.Font  '设置不变的字体大小
+    Private shrinking As Boolean
     Private Tlign, cformat As String
     Private CText, Reduce, befocus As Boolean
     Private Myprefix As String = ""
@@ -291,6 +292,7 @@ Public Class Mytextbox
             If Not (Me.Prefix = "") Then s0 = Me.Prefix + s0
 
         Catch ex As Exception
+            MsgBox(ex.Message)
         End Try
         Return s0
 
@@ -325,10 +327,15 @@ Public Class Mytextbox
         End Try
     End Sub
 
+    Private Sub Mytextbox_FontChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.FontChanged
+        If Not shrinking Then oldFont = Me.Font
+    End Sub
+
     Private Sub Mytextbox_SizeChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.SizeChanged
         Try
-            ' The text is rebuilt from Value at the next ValueChanged.
+            ' The text is rebuilt from Value for the new size.
             Me.Text = ""
+            Call Mytextbox_ValueChanged(sender, e)
 
         Catch eee As Exception
             MsgBox(eee.Message)
@@ -367,15 +374,25 @@ Public Class Mytextbox
                     Me.Controls.Add(mylabel)
 
                     Dim i As Single = oldFont.Size  '设定一个变量记录原来的字号
+                    Dim lastFont As Font = Nothing
                     While i >= 1.0
-                        mylabel.Font = New Font(Me.Font.Name, i, Me.Font.Style)
+                        Dim tryFont As New Font(Me.Font.Name, i, Me.Font.Style)
+                        mylabel.Font = tryFont
+                        If lastFont IsNot Nothing Then lastFont.Dispose()
+                        lastFont = tryFont
                         If mylabel.Width <= Me.Width Then       '设置为宽度小于textbox的宽度
+                            shrinking = True
                             Me.Font = mylabel.Font
+                            shrinking = False
+                            lastFont = Nothing
                             Me.Controls.Remove(mylabel)       '将移去空间
                             Exit While
                         End If
                         i += -0.1F
                     End While
+                    Me.Controls.Remove(mylabel)
+                    mylabel.Dispose()
+                    If lastFont IsNot Nothing Then lastFont.Dispose()
                 Else
                     Me.Font = New Font(Me.Font.Name, oldFont.Size, Me.Font.Style)
                 End If
