@@ -58,7 +58,7 @@ Public Class frmCopyTemp
             mbmxview.RowFilter = "票据模板名称='" & Replace(CmbCopyTemp.Text, "'", "''") & "'"
             TreeView1.Nodes.Clear()
             For t = 0 To mbmxview.Count - 1
-                Call TreeView1.Nodes.Add(mbmxview.Item(t).Item("控件名称"))
+                Call TreeView1.Nodes.Add(CStr(mbmxview.Item(t).Item("模板明细ID")), mbmxview.Item(t).Item("控件名称"))
             Next
 
         Catch ex As Exception
@@ -78,13 +78,13 @@ Public Class frmCopyTemp
     End Sub
 
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
+        Dim pb As New frmprogress
         Try
 
             Dim t As Short
             Dim i, j, k As Short
             Dim n1 As Boolean
             Dim Dr As C1.Data.C1DataRow
-            Dim pb As New frmprogress
             pb.Text = "正在复制模板..."
             pb.Show()
             pb.ProgressBar1.Value = 5
@@ -150,9 +150,8 @@ Public Class frmCopyTemp
 
             pb.ProgressBar1.Value = 65
             For i = 0 To Tmbmx.DataTable.Rows.Count - 1
-                ' Node i is paired with detail row i by position, so the tree and this fill must
-                ' list the same rows in the same order.
-                If TreeView1.Nodes(i).Checked = True Then
+                ' Each detail row is paired with the node keyed by its 模板明细ID.
+                If TreeView1.Nodes(CStr(Tmbmx.DataTable.Rows(i)("模板明细ID"))).Checked = True Then
                     Dr = Tmbmx.DataTable.AddNew
                     For k = 0 To Tmbmx.DataTable.Fields.Count - 1
                         If Not Tmbmx.DataTable.Fields(k).Name = "模板明细ID" And Not Tmbmx.DataTable.Fields(k).Name = "票据模板名称" Then
@@ -173,6 +172,7 @@ Public Class frmCopyTemp
             Me.DialogResult = DialogResult.OK
             Me.Close()
         Catch ex As Exception
+            If Not pb.IsDisposed Then pb.Close()
             MsgBox(ex.Message)
 
         End Try
