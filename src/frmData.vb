@@ -54,8 +54,8 @@ Public Class frmData
             If haschange = True Then
                 Select Case MsgBox("是否保存对资料的更改？", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation)
                     Case MsgBoxResult.Yes
-                        ' If SaveData throws, the Catch shows the message and the form still
-                        ' closes.
+                        ' If SaveData throws, the Catch shows the message and the form stays
+                        ' open.
                         SaveData()
                         Me.DialogResult = Windows.Forms.DialogResult.OK
                     Case MsgBoxResult.Cancel
@@ -65,6 +65,7 @@ Public Class frmData
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            e.Cancel = True
         End Try
     End Sub
 
@@ -233,13 +234,14 @@ Public Class frmData
     ''' <summary>
     ''' Writes every tab page that holds a grid, not just the current one. A page gets its grid only
     ''' when it is selected, so pages never opened are left untouched in the database. There is no
-    ''' Try here, so errors reach the caller's handler.
+    ''' Catch here, so errors reach the caller's handler.
     ''' </summary>
     Private Sub SaveData()
         MyFlex.EndInit()
         Dim mycmd As New OleDbCommand
         mycmd.Connection = frmmain.mycon
         mycmd.Connection.Open()
+        Try
         For i As Short = 0 To TabControl1.TabPages.Count - 1
             If TabControl1.TabPages(i).Controls.Count > 0 Then
                 Dim tabflex As C1FlexGrid = TabControl1.TabPages(i).Controls(0)
@@ -249,11 +251,12 @@ Public Class frmData
                     If dtable.Rows.Count > 0 Then
                         For k As Short = 0 To dtable.Rows.Count - 1
                             ' '|' is the separator in 数值. A cell that contains it is reported and
-                            ' left out of the saved string.
+                            ' saved without the '|' characters.
                             If dtable.Rows(k)(j).ToString.IndexOf("|") = -1 Then
                                 myvalue += dtable.Rows(k)(j) + "|"
                             Else
                                 MsgBox("'" + dtable.Rows(k)(j) + "'包含系统禁用字符'|',请删除'|'字符！", MsgBoxStyle.Exclamation)
+                                myvalue += dtable.Rows(k)(j).ToString.Replace("|", "") + "|"
                             End If
                         Next
                         ' Drops the trailing '|'. A table with no rows keeps an empty 数值, which
@@ -269,7 +272,9 @@ Public Class frmData
                 Next
             End If
         Next
-        mycmd.Connection.Close()
+        Finally
+            mycmd.Connection.Close()
+        End Try
         Mydialogresult = True
         haschange = False
     End Sub
@@ -311,6 +316,8 @@ Public Class frmData
                 mytabpage = New TabPage
                 mytabpage.Text = myfrm.TextBox1.Text
                 TabControl1.TabPages.Add(mytabpage)
+                Mydialogresult = True
+                Call btnenable()
                 MsgBox("新增选项卡成功！", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
@@ -420,6 +427,7 @@ Public Class frmData
                         Exit Sub
                     End If
                 Next
+                If haschange = True Then SaveData()
                 Dim mycmd As New OleDbCommand
                 mycmd.Connection = frmmain.mycon
                 mycmd.Connection.Open()
@@ -530,6 +538,7 @@ Public Class frmData
     End Sub
 
     Private Sub 导入数据ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 导入数据ToolStripMenuItem.Click
+        If MyTable.Columns.Count = 0 Then Exit Sub
         Dim myfiledlg As New OpenFileDialog
         myfiledlg.DefaultExt = "xls"
         myfiledlg.Filter = "Microsoft Excel(*.XLS)|*.XLS|所有文件(*.*)|*.*"
