@@ -106,7 +106,7 @@ Public Class frmFilter
             Exit Sub
 
         Catch ex As Exception
-            MsgBox(ex.Message, MsgBoxStyle.OkOnly)
+            Throw
         End Try
     End Sub
 
@@ -264,6 +264,10 @@ Public Class frmFilter
     Private Sub btnsave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnsave.Click
         Try
             ' A new name is appended and selected, so its slot is the last index.
+            If Planname.Text.Contains("|") Then
+                MsgBox("数据中不能包括以下字符,请修改！" + vbLf + "|", MsgBoxStyle.Information)
+                Exit Sub
+            End If
             If Planname.FindStringExact(Planname.Text) = -1 And Planname.Text.Length > 0 Then Planname.Items.Add(Planname.Text) : Planname.SelectedIndex = Planname.Items.Count - 1
             Filldate()
             MsgBox("保存成功！", MsgBoxStyle.Information)
@@ -324,9 +328,10 @@ Public Class frmFilter
 
     Private Sub C1FlexGrid1_KeyPressEdit(ByVal sender As Object, ByVal e As C1.Win.C1FlexGrid.KeyPressEditEventArgs) Handles C1FlexGrid1.KeyPressEdit
         Try
-            ' These characters are the separators in the stored preset format. This only warns and
-            ' does not block the key.
+            ' These characters are the separators in the stored preset format, so the key is
+            ' blocked.
             If CType(e.KeyChar, String) = "|" Or CType(e.KeyChar, String) = "," Or CType(e.KeyChar, String) = ";" Then
+                e.Handled = True
                 MsgBox("数据中不能包括以下字符,请修改！" + vbLf + "| , ;", MsgBoxStyle.Information)
             End If
 

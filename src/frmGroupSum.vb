@@ -166,7 +166,7 @@ Public Class frmGroupSum
             ' ID; no row is ever inserted.
             MyCommandfa.Update(DS1.Tables("方案表"))
         Catch ex As Exception
-            MsgBox(ex.Message)
+            Throw
         End Try
     End Sub
 
@@ -174,6 +174,10 @@ Public Class frmGroupSum
         Try
             ' Selecting the new name fires SelectedIndexChanged. Its MyPlan slot is still empty,
             ' so the grid is left as is and then saved under that name.
+            If Me.Planname.Text.Contains("|") Then
+                MsgBox("数据中不能包括以下字符,请修改！" & vbLf & "|", MsgBoxStyle.Information)
+                Exit Sub
+            End If
             If Me.Planname.FindStringExact(Me.Planname.Text) = -1 And Me.Planname.Text.Length > 0 Then
                 Me.Planname.Items.Add(Me.Planname.Text)
                 Me.Planname.SelectedIndex = Me.Planname.Items.Count - 1
@@ -243,6 +247,7 @@ Public Class frmGroupSum
         Try
             ' These characters are the cell, row and preset separators of the stored format.
             If e.KeyChar = "|" Or e.KeyChar = "," Or e.KeyChar = ";" Then
+                e.Handled = True
                 MsgBox("数据中不能包括以下字符,请修改！" & vbLf & "| , ;", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
