@@ -14,7 +14,7 @@ Public Class frmNet
             str = sr.ReadLine
             sr.Close()
             If str.Substring(0, 1) = "c" Then
-                ' This fires Myclient_CheckedChanged, which disables OK; setting the text
+                ' This fires Myclient_CheckedChanged, which disables OK while the box is empty; setting the text
                 ' afterwards lets TextChanged enable it again.
                 Myclient.Checked = True
                 LblserverIP.Visible = True
@@ -33,7 +33,7 @@ Public Class frmNet
             LblserverIP.Visible = True
             TxtserverIP.Visible = True
             LblIP.Visible = False
-            btnok.Enabled = False
+            btnok.Enabled = TxtserverIP.Text.Length > 0
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
