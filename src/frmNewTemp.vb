@@ -96,7 +96,7 @@ Public Class frmNewTemp
                 Backimage.Focus()
                 Exit Sub
             End If
-            Dim MyImage As Image = Image.FromFile(Backimage.Text)
+            Using MyImage As Image = Image.FromFile(Backimage.Text)
             ' Exceeding the primary screen in either dimension only warns; the user may continue.
             If MyImage.Height > SystemInformation.PrimaryMonitorSize.Height Or MyImage.Width > SystemInformation.PrimaryMonitorSize.Width Then
                 If MsgBox("背景图片尺寸为：" & MyImage.Width & "×" & MyImage.Height & "；屏幕分辨率为：" & SystemInformation.PrimaryMonitorSize.Width & "×" & SystemInformation.PrimaryMonitorSize.Height & "；建议图片的尺寸小于屏幕分辨率，是否继续？", MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.Critical) = MsgBoxResult.No Then
@@ -123,6 +123,8 @@ Public Class frmNewTemp
                     End If
                 End If
             End If
+
+            End Using
 
             Addnewtemp()
         Catch ex As Exception
@@ -151,6 +153,7 @@ Public Class frmNewTemp
             Me.DialogResult = Windows.Forms.DialogResult.OK
             Me.Close()
         Catch ex As Exception
+            Tpjmb.RejectChanges()
             MsgBox(ex.Message)
         End Try
     End Sub

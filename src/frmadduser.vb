@@ -88,6 +88,7 @@ Public Class frmadduser
                 MsgBox("新密码与确认密码不符！", MsgBoxStyle.Exclamation)
             End If
         Catch ex As Exception
+            TUser.RejectChanges()
             MsgBox(ex.Message)
         End Try
     End Sub
