@@ -54,6 +54,7 @@ Public Class frmUser
             If MyDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Call Loadtree()
             End If
+            MyDialog.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -113,6 +114,7 @@ Public Class frmUser
             If MyDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
                 Call Loadtree()
             End If
+            MyDialog.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -125,6 +127,7 @@ Public Class frmUser
             ' Only the window title carries the selected user name into frmlimit.
             MyDialog.Text = "权限设置—" & TreeView1.SelectedNode.Text
             MyDialog.ShowDialog()
+            MyDialog.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try

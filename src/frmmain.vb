@@ -746,6 +746,7 @@ Public Class frmmain
         Try
             Dim frmuser As New frmUser
             frmuser.ShowDialog()
+            frmuser.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -757,6 +758,7 @@ Public Class frmmain
             frmad.Text = "修改密码-" & Me.StatusStrip1.Items(2).Text
             frmad.lblusername.Text = "旧密码："
             frmad.ShowDialog()
+            frmad.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
