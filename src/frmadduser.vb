@@ -39,11 +39,22 @@ Public Class frmadduser
                 If lblusername.Text = "用户名称：" Then
                     k = False
                     For i = 0 To TUser.Rows.Count - 1
-                        If Txtname.Text = TUser.Rows(i).Item("用户名称") Then
+                        If Me.Text = "新增用户" AndAlso Txtname.Text = TUser.Rows(i).Item("用户名称") Then
                             MsgBox("用户'" & Txtname.Text & "'已经存在！", MsgBoxStyle.Exclamation)
                             Exit Sub
                         End If
                     Next
+                    If Me.Text <> "新增用户" Then
+                        Dim chk As New DataTable
+                        Dim chkcmd As New OleDbDataAdapter("SELECT ID FROM 系统登录表 WHERE 用户名称=? AND ID<>?", mycon)
+                        chkcmd.SelectCommand.Parameters.AddWithValue("用户名称", Txtname.Text)
+                        chkcmd.SelectCommand.Parameters.AddWithValue("ID", TUser.Rows(0).Item("ID"))
+                        chkcmd.Fill(chk)
+                        If chk.Rows.Count > 0 Then
+                            MsgBox("用户'" & Txtname.Text & "'已经存在！", MsgBoxStyle.Exclamation)
+                            Exit Sub
+                        End If
+                    End If
                     If Txtname.Text = "" Then
                         MsgBox("用户名不能为空！", MsgBoxStyle.Exclamation)
                         Exit Sub
@@ -97,23 +108,21 @@ Public Class frmadduser
         Try
             Dim i As Int16
             Dim j As Integer
+            Dim lv As Integer = 0
             If Len(Txtnewpsw.Text) >= 5 Then
                 For i = 0 To Len(Txtnewpsw.Text) - 1
                     j = Asc(Txtnewpsw.Text.Substring(i, 1))
                     If j >= 48 And j <= 57 Then
-                        L.BackColor = Color.Red
-                        M.BackColor = Color.Transparent
-                        H.BackColor = Color.Transparent
+                        lv = Math.Max(lv, 1)
                     ElseIf (j >= 65 And j <= 90) Or (j >= 97 And j <= 122) Then
-                        L.BackColor = Color.Transparent
-                        M.BackColor = Color.Yellow
-                        H.BackColor = Color.Transparent
+                        lv = Math.Max(lv, 2)
                     Else
-                        L.BackColor = Color.Transparent
-                        M.BackColor = Color.Transparent
-                        H.BackColor = Color.Green
+                        lv = Math.Max(lv, 3)
                     End If
                 Next
+                L.BackColor = If(lv = 1, Color.Red, Color.Transparent)
+                M.BackColor = If(lv = 2, Color.Yellow, Color.Transparent)
+                H.BackColor = If(lv = 3, Color.Green, Color.Transparent)
             Else
                 L.BackColor = Color.Red
                 M.BackColor = Color.Transparent
