@@ -140,7 +140,8 @@ Public Class frmfieldset
     End Sub
 
     ''' <summary>
-    ''' btnok has DialogResult OK, so the dialog closes even after an error message.
+    ''' btnok has DialogResult OK; after an error message the result is reset, so the caller does
+    ''' not get OK.
     ''' </summary>
     Private Sub btnok_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnok.Click
         Try
@@ -188,6 +189,7 @@ Public Class frmfieldset
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+            Me.DialogResult = Windows.Forms.DialogResult.None
         End Try
 
     End Sub
