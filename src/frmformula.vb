@@ -17,9 +17,10 @@ Public Class frmformula
             If haschange Then
                 Select Case MsgBox("是否保存对公式的更改?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation)
                     Case MsgBoxResult.Yes
-                        ' Closing goes on even if the save stops at a "No" prompt or fails,
-                        ' because btnok_Click reports its own errors and never sets e.Cancel.
+                        ' btnok_Click reports its own errors; if the save stops at a "No" prompt
+                        ' or fails, haschange stays set and closing is cancelled.
                         btnok_Click(sender, e)
+                        If haschange Then e.Cancel = True
                     Case MsgBoxResult.No
                     Case MsgBoxResult.Cancel
                         e.Cancel = True
@@ -173,7 +174,7 @@ Public Class frmformula
 
     Private Sub 导入公式ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 导入公式ToolStripMenuItem.Click
         Try
-            Dim OpenFileDialog1 As New OpenFileDialog
+            Using OpenFileDialog1 As New OpenFileDialog
             OpenFileDialog1.DefaultExt = "*.rtf"
             OpenFileDialog1.Filter = "RTF Files|*.rtf"
             OpenFileDialog1.RestoreDirectory = True
@@ -182,6 +183,7 @@ Public Class frmformula
                 RichTextBox1.LoadFile(OpenFileDialog1.FileName, RichTextBoxStreamType.PlainText)
                 MsgBox("导入公式成功！", MsgBoxStyle.Information)
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -189,7 +191,7 @@ Public Class frmformula
 
     Private Sub 导出公式ToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 导出公式ToolStripMenuItem.Click
         Try
-            Dim SaveFileDialog1 As New SaveFileDialog
+            Using SaveFileDialog1 As New SaveFileDialog
             SaveFileDialog1.DefaultExt = "*.rtf"
             SaveFileDialog1.Filter = "RTF Files|*.rtf"
             SaveFileDialog1.FileName = "模板公式-" & Me.Text.Substring(6, Len(Me.Text) - 6)
@@ -198,6 +200,7 @@ Public Class frmformula
                 IO.File.WriteAllText(SaveFileDialog1.FileName, RichTextBox1.Text, System.Text.Encoding.Default) ' SaveFile(PlainText) writes "?" for Chinese under Mono
                 MsgBox("导出公式成功！", MsgBoxStyle.Information)
             End If
+            End Using
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -207,6 +210,10 @@ Public Class frmformula
         Try
             Dim s, ptr As String
             Dim k As Int16
+            If RichTextBox1.Text.IndexOf(";") <> -1 Then
+                MsgBox("数据中不能包括';'字符,请修改！", MsgBoxStyle.Information)
+                Exit Sub
+            End If
             If RichTextBox1.Text <> "" Then
                 Tpjmb.Rows(0).Item("模板公式") = ""
                 For Each s In RichTextBox1.Lines
@@ -216,8 +223,8 @@ Public Class frmformula
                         ' save.
                         ptr = s.Substring(s.IndexOf("=") + 1, Len(s) - s.IndexOf("=") - 1)
                         ' This drops the leading "[" and the "]" before "=". In "[金额]=[小写]", "="
-                        ' is at 4, so Substring(1, 2) gives "金额". FindString matches by prefix.
-                        If ListBox1.FindString(s.Substring(1, s.IndexOf("=") - 2)) = -1 Then
+                        ' is at 4, so Substring(1, 2) gives "金额". FindStringExact matches the whole name.
+                        If ListBox1.FindStringExact(s.Substring(1, s.IndexOf("=") - 2)) = -1 Then
                             If MsgBox(s.Substring(0, s.IndexOf("=")) & "不存在，公式错误，是否继续？", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation) = MsgBoxResult.No Then Exit Sub
                         End If
                         ' Tmbmx row k lines up with list item k because the list is bound to
