@@ -10,13 +10,13 @@ Partial Public Class frmintegrate
 
 #Region "加载数据表"
     Private Sub addflex()
+        Dim Mytabd As frmprogress = Nothing
         Try
             ' Row/selection events stay detached while the grid is rebuilt and rebound, and are
             ' reattached at the end.
             RemoveHandler C1FlexGrid1.RowColChange, AddressOf Me.C1FlexGrid1_RowColChange
             RemoveHandler C1FlexGrid1.AfterSelChange, AddressOf Me.C1FlexGrid1_AfterSelChange
 
-            Dim Mytabd As frmprogress
             Mytabd = New frmprogress
             Mytabd.Text = "正在加载数据..."
             Mytabd.Show()
@@ -142,6 +142,11 @@ Partial Public Class frmintegrate
             haschange = False
             Mytabd.Close()
         Catch ex As Exception
+            RemoveHandler C1FlexGrid1.RowColChange, AddressOf Me.C1FlexGrid1_RowColChange
+            RemoveHandler C1FlexGrid1.AfterSelChange, AddressOf Me.C1FlexGrid1_AfterSelChange
+            AddHandler C1FlexGrid1.RowColChange, AddressOf Me.C1FlexGrid1_RowColChange
+            AddHandler C1FlexGrid1.AfterSelChange, AddressOf Me.C1FlexGrid1_AfterSelChange
+            If Mytabd IsNot Nothing Then Mytabd.Close()
             MsgBox(ex.Message)
         End Try
     End Sub
@@ -192,8 +197,14 @@ Partial Public Class frmintegrate
     End Sub
     Private Sub 保存ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 保存ToolStripMenuItem.Click, btnsave.Click
         Try
+            Dim prevOk As Boolean = Mydiaok
+            Mydiaok = False
             Mysave()
-            MsgBox("保存成功！", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
+            If Mydiaok Then
+                MsgBox("保存成功！", MsgBoxStyle.Information + MsgBoxStyle.OkOnly)
+            Else
+                Mydiaok = prevOk
+            End If
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
@@ -295,6 +306,7 @@ Partial Public Class frmintegrate
 
 #Region "导入数据"
     Private Sub 导入数据ToolStripMenuItem1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 导入数据ToolStripMenuItem1.Click, btnsaveexcel.Click
+        Dim MyprogD As frmprogress = Nothing
         Try
             Dim myopen As New OpenFileDialog
             myopen.DefaultExt = "xls"
@@ -310,7 +322,6 @@ Partial Public Class frmintegrate
                 myform.Tablecols.Remove(Len(myform.Tablecols) - 1, 1)
                 myform.Text = "导入-" & myopen.FileName
                 If myform.ShowDialog = Windows.Forms.DialogResult.OK Then
-                    Dim MyprogD As frmprogress
                     MyprogD = New frmprogress
                     MyprogD.Text = "正在导入数据..."
                     MyprogD.Show()
@@ -360,6 +371,7 @@ Partial Public Class frmintegrate
                 End If
             End If
         Catch ex As Exception
+            If MyprogD IsNot Nothing Then MyprogD.Close()
             MsgBox(ex.Message)
         End Try
 
