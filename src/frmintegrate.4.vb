@@ -83,9 +83,11 @@ Partial Public Class frmintegrate
                     Next
                 Else
                     C1FlexGrid1.DataSource = Nothing
-                    ' The added last row receives the totals. Data rows are rewritten from dv1
+                    ' Only the header row is kept, so the totals of an earlier run are not summed
+                    ' again. The last row receives the totals. Data rows are rewritten from dv1
                     ' starting at row 1.
-                    C1FlexGrid1.Rows.Count += 1
+                    C1FlexGrid1.Rows.Count = 1
+                    C1FlexGrid1.Rows.Count = dv1.Count + 2
                     For i1 As Short = 0 To C1FlexGrid1.Cols.Count - 1
                         C1FlexGrid1(0, i1) = mytable.Columns(i1).Caption
                         For ii1 As Short = 0 To dv1.Count - 1
@@ -123,10 +125,10 @@ Partial Public Class frmintegrate
 
     Private Sub AddFlexData()
         ' printcell must be at least Rows x Cols, including header row 0. A cell holding Nothing
-        ' throws here, so DialogResult is not set.
+        ' is stored as an empty string.
         For i As Short = 0 To C1FlexGrid1.Rows.Count - 1
             For j As Short = 0 To C1FlexGrid1.Cols.Count - 1
-                printcell(i, j) = (C1FlexGrid1(i, j)).ToString
+                printcell(i, j) = Convert.ToString(C1FlexGrid1(i, j))
             Next
         Next
     End Sub
