@@ -62,7 +62,7 @@ Partial Public Class frmintegrate
                                     ElseIf C1FlexGrid1(selrow, coli) = "" Then
                                         Desrow = Replace(Desrow, "[" & C1FlexGrid1.Cols(coli).Caption & "]", "0", 1, -1, CompareMethod.Text)
                                     Else
-                                        Desrow = Replace(Desrow, "[" & C1FlexGrid1.Cols(coli).Caption & "]", C1FlexGrid1(selrow, coli), 1, -1, CompareMethod.Text)
+                                        Desrow = Replace(Desrow, "[" & C1FlexGrid1.Cols(coli).Caption & "]", IIf(IsNumeric(C1FlexGrid1(selrow, coli)), C1FlexGrid1(selrow, coli), """" & Replace(C1FlexGrid1(selrow, coli), """", """""") & """"), 1, -1, CompareMethod.Text)
                                     End If
                                 End If
                             Next
@@ -225,7 +225,7 @@ Partial Public Class frmintegrate
             C1FlexGrid1.PrintParameters.PrintDocument.DefaultPageSettings.Landscape = CType(Tprintset.Rows(0).Item("横向"), Boolean)
             For i = 0 To C1FlexGrid1.PrintParameters.PrintDocument.PrinterSettings.PaperSizes.Count - 1
                 If C1FlexGrid1.PrintParameters.PrintDocument.PrinterSettings.PaperSizes(i).PaperName = Tprintset.Rows(0).Item("纸张") Then
-                    C1FlexGrid1.PrintParameters.PrintDocument.DefaultPageSettings.PaperSize = printdoc.PrinterSettings.PaperSizes(i)
+                    C1FlexGrid1.PrintParameters.PrintDocument.DefaultPageSettings.PaperSize = C1FlexGrid1.PrintParameters.PrintDocument.PrinterSettings.PaperSizes(i)
                 End If
             Next
             C1FlexGrid1.PrintParameters.PrintDocument.DefaultPageSettings.Margins.Bottom = Tprintset.Rows(0).Item("下") / 2.540650406504065
@@ -281,6 +281,7 @@ Partial Public Class frmintegrate
             frmPreview.C1PrintPreview1.Document = C1FlexGrid1.PrintParameters.PrintDocument
             frmPreview.c1pBtnFilePrint1.Action = C1.Win.C1PrintPreview.ToolBarButtonActionEnum.FilePrint
             frmPreview.ShowDialog()
+            frmPreview.Dispose()
             ' Runs after the preview closes, so the grid keeps its print styling while the preview
             ' is open.
             returnflex()
