@@ -81,7 +81,7 @@ Public Class frmmostsql
         Try
             ' This only adds the name to the list. Nothing reaches the database until btnok is
             ' clicked.
-            If Planname.FindStringExact(Planname.Text) = -1 And Planname.Text.Length > 0 Then
+            If Planname.FindStringExact(Planname.Text) = -1 And Planname.Text.Length > 0 And Not Planname.Text.Contains("|") Then
                 Planname.Items.Add(Planname.Text)
                 Planname.SelectedIndex = Planname.Items.Count - 1
                 MsgBox("保存成功！", MsgBoxStyle.Information)
@@ -307,6 +307,7 @@ Public Class frmmostsql
         Try
             ' "|", "," and ";" are the separators of the stored plan format.
             If e.KeyChar = "|" Or e.KeyChar = "," Or e.KeyChar = ";" Then
+                e.Handled = True
                 MsgBox("数据中不能包括以下字符,请修改！" & vbLf & "| , ;", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
