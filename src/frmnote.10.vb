@@ -201,6 +201,7 @@ Partial Public Class frmnote
 
             MsgBox("保存资料成功！", MsgBoxStyle.Information)
         Catch ex As System.Exception
+            If frmprogress IsNot Nothing AndAlso Not frmprogress.IsDisposed Then frmprogress.Close()
             MsgBox(ex.Message)
         End Try
     End Sub

@@ -151,6 +151,7 @@ Partial Public Class frmnote
             frmprogress.ProgressBar1.Value = 100
             frmprogress.Close()
         Catch ex As Exception
+            If frmprogress IsNot Nothing AndAlso Not frmprogress.IsDisposed Then frmprogress.Close()
             MsgBox(ex.Message)
         End Try
 
@@ -207,6 +208,7 @@ Partial Public Class frmnote
             frmprogress.Close()
             CoverPanel.SendToBack()
         Catch ex As Exception
+            If frmprogress IsNot Nothing AndAlso Not frmprogress.IsDisposed Then frmprogress.Close()
             MsgBox(ex.Message)
         End Try
 
