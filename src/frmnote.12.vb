@@ -28,7 +28,7 @@ Partial Public Class frmnote
             saveDialog.Title = "导出票据数据"
 
             If saveDialog.ShowDialog = Windows.Forms.DialogResult.OK Then
-                Dim myfile As New System.IO.StreamWriter(saveDialog.FileName)
+                Using myfile As New System.IO.StreamWriter(saveDialog.FileName)
                 Dim tmpstr As String = ("")
                 ' Row i of Tmbmx is taken to describe BackPanel.Controls(i), so both must be in
                 ' the same order. A mismatched control fails the cast and is reported by the
@@ -67,7 +67,7 @@ Partial Public Class frmnote
                 ' Drops the trailing separator, e.g. "a|b|" becomes "a|b". If no field was
                 ' written, the length is -1 and Substring throws.
                 myfile.Write(tmpstr.Substring(0, Len(tmpstr) - 1))
-                myfile.Close()
+                End Using
                 MsgBox("导出" & saveDialog.FileName & "成功！", MsgBoxStyle.Information)
             End If
         Catch ex As Exception
