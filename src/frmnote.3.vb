@@ -219,7 +219,7 @@ Partial Public Class frmnote
                                 If Not Mycom.C1Combo1.GetItemText(i, comboleftcol(BackPanel.Controls.IndexOf(sender.parent))).ToString.IndexOf(Mycom.C1Combo1.Text) = -1 Then
                                     Mycom.C1Combo1.SelectedIndex = i
                                     MyRowChange(sender, e)
-                                    Exit Sub
+                                    Exit For
                                 End If
                             Next
                         End If
