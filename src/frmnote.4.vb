@@ -31,9 +31,13 @@ Partial Public Class frmnote
                                     Call myValueChanged(con, e)
                                 Case Else
                                     ' Non-combo fields take the looked-up cell text through
-                                    ' Recontrol. consel stays where it was for these fields.
+                                    ' Recontrol. consel is moved here for the call only, so the
+                                    ' formulas that depend on this field run.
                                     Recontrol(n, sender.Columns.Item(Tmbmx.Rows(n).Item("关联表字段")).CellText(sender.SelectedIndex))
+                                    Dim oldconsel As Short = consel
+                                    consel = n
                                     Call myValueChanged(BackPanel.Controls(n), e)
+                                    consel = oldconsel
                             End Select
                         End If
                     End If
@@ -254,21 +258,21 @@ Partial Public Class frmnote
                                                     Case "标签"
                                                         cons2 = BackPanel.Controls(i)
                                                         If IsDBNull(cons2.Value) Or cons2.Text = "" Then
-                                                            st = Replace(st, "[[" + BackPanel.Controls(i).Name + "]]", "0", 1, -1, CompareMethod.Text)
+                                                            st = Replace(st, "[" + BackPanel.Controls(i).Name + "]", "0", 1, -1, CompareMethod.Text)
                                                         Else
                                                             st = Replace(st, "[" + BackPanel.Controls(i).Name + "]", ScriptLiteral(cons2.Value), 1, -1, CompareMethod.Text)
                                                         End If
                                                     Case "金额明细"
                                                         cons3 = BackPanel.Controls(i)
                                                         If IsDBNull(cons3.value) Or cons3.value = "" Then
-                                                            st = Replace(st, "[[" + BackPanel.Controls(i).Name + "]]", "0.00", 1, -1, CompareMethod.Text)
+                                                            st = Replace(st, "[" + BackPanel.Controls(i).Name + "]", "0.00", 1, -1, CompareMethod.Text)
                                                         Else
                                                             st = Replace(st, "[" + BackPanel.Controls(i).Name + "]", ScriptLiteral(cons3.value), 1, -1, CompareMethod.Text)
                                                         End If
                                                     Case "间隔框"
                                                         cons4 = BackPanel.Controls(i)
                                                         If IsDBNull(cons4.Value) Or cons4.Value = "" Then
-                                                            st = Replace(st, "[[" + BackPanel.Controls(i).Name + "]]", "0.00", 1, -1, CompareMethod.Text)
+                                                            st = Replace(st, "[" + BackPanel.Controls(i).Name + "]", "0.00", 1, -1, CompareMethod.Text)
                                                         Else
                                                             st = Replace(st, "[" + BackPanel.Controls(i).Name + "]", ScriptLiteral(cons4.Value), 1, -1, CompareMethod.Text)
                                                         End If
