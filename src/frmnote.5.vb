@@ -86,7 +86,7 @@ Partial Public Class frmnote
                     Dim gsbianjikz As Myspace = CType(BackPanel.Controls(i), Myspace)
                     If Tmbmx.Rows(i)("MT1") = "编码" Then
                         gsbianjikz.Value = v
-                    Else
+                    ElseIf v <> "" Then
                         gsbianjikz.Value = Format(CDbl(v), "##########0.00")
                     End If
                 Case "检查框"
