@@ -69,6 +69,7 @@ Partial Public Class frmnote
                     ' Without a calibration row for the chosen printer, nothing is printed.
                     If Jzdataview.Count = 0 Then
                         MsgBox("设置打印机不存在,请重新在打印校准中设置打印机。", MsgBoxStyle.Exclamation, Nothing)
+                        myPreviewPrintDoc.Dispose()
                         Exit Sub
                     End If
                     ' The saved calibration offsets replace the preview offset of 10.
@@ -128,7 +129,11 @@ Partial Public Class frmnote
                             MyPrintDocument1.Print()
                     End Select
                 End If
+            Else
+                Tpjmb.Rows(0).Item("左边距") = zxbj
+                Tpjmb.Rows(0).Item("顶边距") = dbbj
             End If
+            myPreviewPrintDoc.Dispose()
             ' This reset is skipped if an exception occurs.
             pagenumber = 1
         Catch ex As Exception
