@@ -106,7 +106,7 @@ Partial Public Class frmnote
                                 ' P字符间隔 millimetres apart. The spaces inserted after ";" pad each
                                 ' part within its column.
                                 For Each printstr As String In texttmp.Split(";")
-                                    e.Graphics.DrawString(printstr, Fontpreview(Tmbmx.Rows(i)("P字体")), New SolidBrush(Color.Black), CSng(printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937), printY)
+                                    e.Graphics.DrawString(printstr, Fontpreview(Tmbmx.Rows(i)("P字体")), Brushes.Black, CSng(printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937), printY)
                                     printslide += 1
                                 Next
                             End If
@@ -121,10 +121,10 @@ Partial Public Class frmnote
                                 ' ends there. Slide then skips the sign's extra characters, so
                                 ' Text needs at least digit + Len(moneysign) - 1 characters.
                                 If moneytmp.Text.Substring(printslide, 1) = moneytmp.moneysign.Substring(0, 1) Then
-                                    e.Graphics.DrawString(moneytmp.Text.Substring(printslide, Len(moneytmp.moneysign)), Fontpreview(Tmbmx.Rows(i)("P字体")), New SolidBrush(Color.Black), printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937 - Fontpreview(Tmbmx.Rows(i)("P字体")).Size * 0.2 - (Len(moneytmp.moneysign) - 1) * Fontpreview(Tmbmx.Rows(i)("P字体")).Size, printY)
+                                    e.Graphics.DrawString(moneytmp.Text.Substring(printslide, Len(moneytmp.moneysign)), Fontpreview(Tmbmx.Rows(i)("P字体")), Brushes.Black, printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937 - Fontpreview(Tmbmx.Rows(i)("P字体")).Size * 0.2 - (Len(moneytmp.moneysign) - 1) * Fontpreview(Tmbmx.Rows(i)("P字体")).Size, printY)
                                     slide = Len(moneytmp.moneysign) - 1
                                 Else
-                                    e.Graphics.DrawString(moneytmp.Text.Substring(printslide + slide, 1), Fontpreview(Tmbmx.Rows(i)("P字体")), New SolidBrush(Color.Black), printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937, printY)
+                                    e.Graphics.DrawString(moneytmp.Text.Substring(printslide + slide, 1), Fontpreview(Tmbmx.Rows(i)("P字体")), Brushes.Black, printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937, printY)
 
                                 End If
                             Next
@@ -135,9 +135,9 @@ Partial Public Class frmnote
                                 ' A "×" box gets a "○" drawn at the same position, and then the
                                 ' "×" itself over it.
                                 If spacetmp.Text.Substring(printslide, 1) = "×" Then
-                                    e.Graphics.DrawString("○", Fontpreview(Tmbmx.Rows(i)("P字体")), New SolidBrush(Color.Black), printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937, printY)
+                                    e.Graphics.DrawString("○", Fontpreview(Tmbmx.Rows(i)("P字体")), Brushes.Black, printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937, printY)
                                 End If
-                                e.Graphics.DrawString(spacetmp.Text.Substring(printslide, 1), Fontpreview(Tmbmx.Rows(i)("P字体")), New SolidBrush(Color.Black), printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937, printY)
+                                e.Graphics.DrawString(spacetmp.Text.Substring(printslide, 1), Fontpreview(Tmbmx.Rows(i)("P字体")), Brushes.Black, printX + Tmbmx.Rows(i)("P字符间隔") * printslide * 3.937, printY)
                             Next
                         Case "检查框"
                             Dim checktmp As Mycheckbox
@@ -253,11 +253,12 @@ Partial Public Class frmnote
                                         ' drawn.
                                         If (Ceiling(printw / Mydrawfont2.GetHeight())) < printlength2 Then
                                             For Myfontsize As Single = Mydrawfont2.Size To 1 Step -0.01
-                                                Dim Myfont As New Font(Mydrawfont2.Name, Myfontsize, Mydrawfont2.Style)
+                                                Using Myfont As New Font(Mydrawfont2.Name, Myfontsize, Mydrawfont2.Style)
                                                 If (Ceiling(printw / Myfont.GetHeight())) >= printlength2 Then
-                                                    e.Graphics.DrawString(BackPanel.Controls.Item(i).Text, Myfont, New SolidBrush(Color.Black), printX + printstrX, printY + printstrY)
+                                                    e.Graphics.DrawString(BackPanel.Controls.Item(i).Text, Myfont, Brushes.Black, printX + printstrX, printY + printstrY)
                                                     Exit For
                                                 End If
+                                                End Using
                                             Next
                                         Else
                                             e.Graphics.DrawString(BackPanel.Controls.Item(i).Text, Fontpreview(Tmbmx.Rows(i)("P字体")), New SolidBrush(Color.Black), printX + printstrX, printY + printstrY)
