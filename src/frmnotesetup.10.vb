@@ -22,13 +22,13 @@ Partial Public Class frmnotesetup
     ''' overwrite some of them.
     ''' </summary>
     Private Sub newcontrol()
+        Dim aaa As C1DataRow = Nothing
         Try
             Dim querychange As Boolean
             Dim printchange As Boolean
             Dim m As Short
             Dim j As Short
 
-            Dim aaa As C1DataRow
             ' AddNew appends the row at the end of the table. The scan below relies on that,
             ' because it stops one row short of the last.
             aaa = Tmbmx.DataTable.AddNew()
@@ -70,7 +70,7 @@ Partial Public Class frmnotesetup
                 ' 1000 px wide with 页宽 200 gives 5 px per unit, so a left of 250 becomes 250.00 /
                 ' 5 = 50.00.
                 .Item("p左边距") = Format((addframe.Left - MDIchild.AutoScrollPosition.X) / (MDIchild.BackgroundImage.Width / Tpjmb.Rows(0)("页宽")), "#####.00")
-                .Item("p顶边距") = Format((addframe.Top - MDIchild.AutoScrollPosition.Y) / ((MDIchild.BackgroundImage.Height + addframe.Height / 2) / Tpjmb.Rows(0)("页高")), "#####.00")
+                .Item("p顶边距") = Format((addframe.Top - MDIchild.AutoScrollPosition.Y) / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
 
                 .Item("p宽度") = Format(addframe.Width / (MDIchild.BackgroundImage.Width / Tpjmb.Rows(0)("页宽")), "#####.00")
                 .Item("p高度") = Format(addframe.Height / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
@@ -323,7 +323,7 @@ Partial Public Class frmnotesetup
                     aaa("MT2") = "3"
                     Image1.SizeMode = CInt(aaa("MT2"))
                     ' This overrides the general print top and uses the plain height ratio.
-                    aaa("p顶边距") = Format(addframe.Top / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
+                    aaa("p顶边距") = Format((addframe.Top - MDIchild.AutoScrollPosition.Y) / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
 
                 Case "条形码"
                     Dim Barcode1 As New Mybarcode
@@ -343,13 +343,14 @@ Partial Public Class frmnotesetup
                     aaa("MT2") = "012345678905"
                     aaa("MT4") = "默认"
 
-                    aaa("p顶边距") = Format(addframe.Top / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
+                    aaa("p顶边距") = Format((addframe.Top - MDIchild.AutoScrollPosition.Y) / (MDIchild.BackgroundImage.Height / Tpjmb.Rows(0)("页高")), "#####.00")
 
             End Select
             ' This is reached only when every step above succeeded. Any exception shows its
             ' message and leaves the flag as it was.
             haschange = True
         Catch ex As Exception
+            If aaa IsNot Nothing Then aaa.Delete()
             MsgBox(ex.Message)
         End Try
 
@@ -367,6 +368,9 @@ Partial Public Class frmnotesetup
             Tmbmx.DataTable.RejectChanges()
             addctl = False
             haschange = False
+            For i As Integer = MDIchild.Controls.Count - 1 To 0 Step -1
+                MDIchild.Controls(i).Dispose()
+            Next
             MDIchild.Controls.Clear()
             ' The scroll is reset before rebuilding, because the stored positions leave out the
             ' scroll offset.
