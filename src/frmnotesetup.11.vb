@@ -102,7 +102,7 @@ Partial Public Class frmnotesetup
 
     Private Sub TAB键顺序ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TAB键顺序ToolStripMenuItem.Click
         Try
-            Dim frmTab As New frmTab
+            Using frmTab As New frmTab
             Dim Etmbmx As New C1.Data.Express.C1ExpressView()
             Etmbmx.BindingContextCtrl = Me
             Etmbmx.ExpressTableComponent = Tmbmx
@@ -128,6 +128,7 @@ Partial Public Class frmnotesetup
                 Next
                 haschange = True
             End If
+            End Using
         Catch caught As Exception
             MsgBox(caught.Message)
         End Try
