@@ -14,10 +14,9 @@ Partial Public Class frmnotesetup
             Dim rs As Boolean
             rs = MsgBox("是否重新打印定位全部控件？", MsgBoxStyle.Information + MsgBoxStyle.YesNo) = MsgBoxResult.Yes
             If rs Then
-                Dim bmp As Image
                 ' The image is used only for its pixel width and height. If the file is missing,
                 ' the exception goes to the handler below before any row is touched.
-                bmp = Image.FromFile(Tpjmb.Rows(0)("背景图片"))
+                Using bmp As Image = Image.FromFile(Tpjmb.Rows(0)("背景图片"))
                 Dim ix As Short
                 ' Rows are rewritten in place one at a time. If any row throws, the rows before it
                 ' keep their new values and haschange stays False. Because ix is a Short, the loop
@@ -94,7 +93,7 @@ Partial Public Class frmnotesetup
                                 Tmbmx.DataTable.Rows(ix).Item("P自动换行") = Tmbmx.DataTable.Rows(ix).Item("MC5")
                             Case "日期"
                                 Tmbmx.DataTable.Rows(ix).Item("P顶边距") = Format(((Tmbmx.DataTable.Rows(ix).Item("M顶边距") + (Tmbmx.DataTable.Rows(ix).Item("M高度") / 2)) - (fontpreview(Tmbmx.DataTable.Rows(ix).Item("M字体")).GetHeight * 0.3528)) / (bmp.Height / Tpjmb.Rows(0)("页宽")), "#####.00")
-                                Tmbmx.DataTable.Rows(ix).Item("P字符间隔") = Format((Tmbmx.DataTable.Rows(ix).Item("MT4") + fontpreview(Tmbmx.DataTable.Rows(ix).Item("M字体")).GetHeight() * 0.3528) / (bmp.Height / Tpjmb.Rows(0)("页宽")), "#####.00")
+                                Tmbmx.DataTable.Rows(ix).Item("P字符间隔") = Format((Tmbmx.DataTable.Rows(ix).Item("MT4") + fontpreview(Tmbmx.DataTable.Rows(ix).Item("M字体")).GetHeight() * 0.3528) / (bmp.Width / Tpjmb.Rows(0)("页高")), "#####.00")
                             Case "金额明细"
                                 Tmbmx.DataTable.Rows(ix).Item("P左边距") = Format((Tmbmx.DataTable.Rows(ix).Item("M左边距") + (Tmbmx.DataTable.Rows(ix).Item("P宽度") / Tmbmx.DataTable.Rows(ix).Item("MT3")) * 0.3) / (bmp.Width / Tpjmb.Rows(0)("页高")), "#####.00")
                                 Tmbmx.DataTable.Rows(ix).Item("P字符间隔") = Format(Tmbmx.DataTable.Rows(ix).Item("P宽度") / Tmbmx.DataTable.Rows(ix).Item("MT3"), "###.00")
@@ -104,7 +103,7 @@ Partial Public Class frmnotesetup
                                 '字体高度
                             Case "间隔框"
                                 Tmbmx.DataTable.Rows(ix).Item("P顶边距") = Format(((Tmbmx.DataTable.Rows(ix).Item("M顶边距") + (Tmbmx.DataTable.Rows(ix).Item("M高度") / 2)) - (fontpreview(Tmbmx.DataTable.Rows(ix).Item("M字体")).GetHeight * 0.3528)) / (bmp.Height / Tpjmb.Rows(0)("页宽")), "#####.00")
-                                Tmbmx.DataTable.Rows(ix).Item("P左边距") = Format((Tmbmx.DataTable.Rows(ix).Item("M左边距") + (Tmbmx.DataTable.Rows(ix).Item("M高度") / 2) - (fontpreview(Tmbmx.DataTable.Rows(ix).Item("M字体")).GetHeight * 0.3528)) / (bmp.Height / Tpjmb.Rows(0)("页宽")), "#####.00")
+                                Tmbmx.DataTable.Rows(ix).Item("P左边距") = Format((Tmbmx.DataTable.Rows(ix).Item("M左边距") + (Tmbmx.DataTable.Rows(ix).Item("M高度") / 2) - (fontpreview(Tmbmx.DataTable.Rows(ix).Item("M字体")).GetHeight * 0.3528)) / (bmp.Width / Tpjmb.Rows(0)("页高")), "#####.00")
                                 If Tmbmx.DataTable.Rows(ix).Item("MT1") = "金额间隔" Then
                                     Tmbmx.DataTable.Rows(ix).Item("P字符间隔") = Format(Tmbmx.DataTable.Rows(ix).Item("P宽度") / ((Tmbmx.DataTable.Rows(ix).Item("MT3") - Tmbmx.DataTable.Rows(ix).Item("MT2")) + 2), "###.00")
                                 Else
@@ -113,6 +112,7 @@ Partial Public Class frmnotesetup
                         End Select
                     End If
                 Next
+                End Using
                 MsgBox("智能打印定位成功！", MsgBoxStyle.Information)
                 ' Set only after every row has been recomputed, so the form records the change
                 ' only when the run finishes.
@@ -132,6 +132,7 @@ Partial Public Class frmnotesetup
             ' form.
             formuler.Text = "公式编辑器-" & Me.Text
             formuler.ShowDialog()
+            formuler.Dispose()
         Catch ex As Exception
             MsgBox(ex.Message)
         End Try
