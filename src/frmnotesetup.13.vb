@@ -13,8 +13,8 @@ Partial Public Class frmnotesetup
     ''' named in Mycontrol, after the user confirms.
     ''' </summary>
     Private Sub 智能打印定位ToolStripMenuItem1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles 智能打印定位ToolStripMenuItem1.Click
+        Dim oSourceImage As Image = Nothing
         Try
-            Dim oSourceImage As Image
             Dim aa As Short
             Dim a As String
             If MsgBox("是否重新打印定位控件'" & Mycontrol & "'？", MsgBoxStyle.Information + vbYesNo) = MsgBoxResult.Yes Then
@@ -92,14 +92,14 @@ Partial Public Class frmnotesetup
                                         Tmbmx.DataTable.Rows(aa).Item("P自动换行") = Tmbmx.DataTable.Rows(aa).Item("MC5")
                                     Case "日期"
                                         Tmbmx.DataTable.Rows(aa).Item("P顶边距") = Format((Tmbmx.DataTable.Rows(aa).Item("M顶边距") + Tmbmx.DataTable.Rows(aa).Item("M高度") / 2 - Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Height / Tpjmb.Rows(0).Item("页宽")), "#####.00")
-                                        Tmbmx.DataTable.Rows(aa).Item("P字符间隔") = Format((Tmbmx.DataTable.Rows(aa).Item("MT4") + Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Height / Tpjmb.Rows(0).Item("页宽")), "#####.00")
+                                        Tmbmx.DataTable.Rows(aa).Item("P字符间隔") = Format((Tmbmx.DataTable.Rows(aa).Item("MT4") + Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Width / Tpjmb.Rows(0).Item("页高")), "#####.00")
                                     Case "金额明细"
                                         Tmbmx.DataTable.Rows(aa).Item("P左边距") = Format((Tmbmx.DataTable.Rows(aa).Item("M左边距") + Tmbmx.DataTable.Rows(aa).Item("P宽度") / Tmbmx.DataTable.Rows(aa).Item("MT3") * 0.3) / (oSourceImage.Width / Tpjmb.Rows(0).Item("页高")), "#####.00")
                                         Tmbmx.DataTable.Rows(aa).Item("P字符间隔") = Format(Tmbmx.DataTable.Rows(aa).Item("P宽度") / Tmbmx.DataTable.Rows(aa).Item("MT3"), "###.00")
                                         Tmbmx.DataTable.Rows(aa).Item("P顶边距") = Format((Tmbmx.DataTable.Rows(aa).Item("M顶边距") + Tmbmx.DataTable.Rows(aa).Item("MT2") * 0.3528 + (Tmbmx.DataTable.Rows(aa).Item("M高度") - Tmbmx.DataTable.Rows(aa).Item("MT2") * 0.3528) / 2 - Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Height / Tpjmb.Rows(0).Item("页宽")), "#####.00")
                                     Case "间隔框"
                                         Tmbmx.DataTable.Rows(aa).Item("P顶边距") = Format((Tmbmx.DataTable.Rows(aa).Item("M顶边距") + Tmbmx.DataTable.Rows(aa).Item("M高度") / 2 - Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Height / Tpjmb.Rows(0).Item("页宽")), "#####.00")
-                                        Tmbmx.DataTable.Rows(aa).Item("P左边距") = Format((Tmbmx.DataTable.Rows(aa).Item("M左边距") + Tmbmx.DataTable.Rows(aa).Item("M高度") / 2 - Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Height / Tpjmb.Rows(0).Item("页宽")), "#####.00")
+                                        Tmbmx.DataTable.Rows(aa).Item("P左边距") = Format((Tmbmx.DataTable.Rows(aa).Item("M左边距") + Tmbmx.DataTable.Rows(aa).Item("M高度") / 2 - Me.fontpreview(Tmbmx.DataTable.Rows(aa).Item("M字体")).GetHeight * 0.3528) / (oSourceImage.Width / Tpjmb.Rows(0).Item("页高")), "#####.00")
                                         If Tmbmx.DataTable.Rows(aa).Item("MT1") = "金额间隔" Then Tmbmx.DataTable.Rows(aa).Item("P字符间隔") = Format(Tmbmx.DataTable.Rows(aa).Item("P宽度") / (Tmbmx.DataTable.Rows(aa).Item("MT3") - Tmbmx.DataTable.Rows(aa).Item("MT2") + 2), "###.00") Else Tmbmx.DataTable.Rows(aa).Item("P字符间隔") = Format(Tmbmx.DataTable.Rows(aa).Item("P宽度") / Tmbmx.DataTable.Rows(aa).Item("MT4"), "###.00")
                                 End Select
                             End If
@@ -116,6 +116,8 @@ Partial Public Class frmnotesetup
             End If
         Catch ex As Exception
             MsgBox(ex.Message)
+        Finally
+            If oSourceImage IsNot Nothing Then oSourceImage.Dispose()
         End Try
     End Sub
 #End Region
