@@ -182,6 +182,9 @@ Partial Public Class frmnotesetup
             MDIchild.Show()
             frmprogress.Close()
         Catch ex As Exception
+            If frmprogress IsNot Nothing Then
+                frmprogress.Close()
+            End If
             MsgBox(ex.Message)
         End Try
 
