@@ -195,7 +195,11 @@ Partial Public Class frmnotesetup
                 ' from shifting indices still to be visited.
                 For i = MDIchild.Controls.Count - Tmbmx.DataTable.Rows.Count - 1 To 0 Step -1 '删除锚点label
                     If MDIchild.Controls(i).Name.ToString = "" Then
+                        Dim oldl As Control = MDIchild.Controls(i)
+                        Dim oldf As Font = oldl.Font
                         MDIchild.Controls.RemoveAt(i)
+                        oldl.Dispose()
+                        If oldf IsNot MDIchild.Font Then oldf.Dispose()
                     End If
                 Next
                 ' The orange outline appears only for a single selection while the lock button

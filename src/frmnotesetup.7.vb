@@ -208,7 +208,16 @@ Partial Public Class frmnotesetup
             ' Runs from the end so that RemoveAt does not shift the indices still to be visited.
             ' Unnamed controls are removed before the hit test.
             For i = (MDIchild.Controls.Count - 1) To 0 Step -1
-                If MDIchild.Controls.Item(i).Name.ToString = "" Then MDIchild.Controls.RemoveAt(i)
+                If MDIchild.Controls.Item(i).Name.ToString = "" Then
+                    Dim oldl As Control = MDIchild.Controls(i)
+                    Dim oldf As Font = oldl.Font
+                    MDIchild.Controls.RemoveAt(i)
+                    ' The unnamed adding frame is used again below, so only handle labels go.
+                    If TypeOf oldl Is Label Then
+                        oldl.Dispose()
+                        If oldf IsNot MDIchild.Font Then oldf.Dispose()
+                    End If
+                End If
             Next i
             btnable(False)
             Displaystatus.Text = ""
