@@ -109,6 +109,18 @@ Public Class BillFormTests
         Assert.Empty(Ui.Messages)
     End Sub
 
+    ' A formula counts the fields still empty as 0: a label, a money detail and a spaced amount.
+    <Fact>
+    Public Sub EmptyFieldsCountAsZeroInAFormula()
+        Dim got As String = Nothing
+        OpenBill(Sub(f)
+                     Type(f, "单价", "2")
+                     got = Field(f, "运费").Text
+                 End Sub, "UPDATE 票据模板表 SET 模板公式='[运费]=[单价]+[说明]+[金额明细]+[大写间隔]'; UPDATE 模板明细表 SET M预置数据='' WHERE 控件名称 IN ('说明','金额明细')")
+        Assert.Equal("2.00", got)
+        Assert.Empty(Ui.Messages)
+    End Sub
+
     Private Shared ReadOnly PdfFolder As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.UserProfile), "PDF")
     Private Shared Function Pdfs() As String()
         Return If(IO.Directory.Exists(PdfFolder), IO.Directory.GetFiles(PdfFolder, "*.pdf"), New String() {})

@@ -172,6 +172,7 @@ Public Class DesignerTests
         Assert.Equal("标签0 标签 10 10 100 40,间隔框0 间隔框 10 130 100 40,图片0 图片 250 130 100 40",
                      Session.Execute("SELECT group_concat(控件名称||' '||M控件类型||' '||M左边距||' '||M顶边距||' '||M宽度||' '||M高度, ',') FROM 模板明细表 WHERE 票据模板名称='T' AND 控件名称 IN ('标签0','间隔框0','图片0')"))
         Assert.Equal(9L, Session.Execute("SELECT count(DISTINCT M控件类型) FROM 模板明细表"))
+        Assert.Equal("5.00", Session.Execute("SELECT printf('%.2f',P顶边距) FROM 模板明细表 WHERE 控件名称='标签0'")) ' 10 px of 200 on a 100 mm page
         main.Dispose()
     End Sub
 

@@ -1,5 +1,9 @@
 ' The field controls' own rules: amounts in Chinese and English capitals, dates in their styles, digits per cell.
 Public Class FieldRulesTests
+    Private Shared Sub Fire(c As Control, name As String, Optional e As EventArgs = Nothing)
+        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
+    End Sub
+
     <Theory>
     <InlineData("0.05", "零伍分")>
     <InlineData("5.05", "伍元零伍分")>
@@ -48,6 +52,26 @@ Public Class FieldRulesTests
         Dim s As New Myspace With {.Spacestyle = "金额间隔", .highdigit = 5, .lowdigit = 12}
         s.Value = "123.45"
         Assert.Equal("××壹贰叁肆伍", s.Text)
+    End Sub
+
+    ' A prefilled amount typed over in its first cell keeps its other digits.
+    <Fact>
+    Public Sub AnAmountIsTypedOverInItsCells()
+        Ui.Reset() : Ui.Answer()
+        Dim s As New Myspace With {.Spacestyle = "金额间隔", .highdigit = 5, .lowdigit = 12}
+        s.Value = "123.45"
+        Fire(s, "OnGotFocus") : s.Col = 0 : Fire(s, "OnKeyPress", New KeyPressEventArgs("9"c)) : Fire(s, "OnLostFocus")
+        Assert.Equal("90123.45", s.Value)
+        Assert.Empty(Ui.Messages)
+    End Sub
+
+    <Fact>
+    Public Sub AResizedFieldShowsItsValueAgain()
+        Dim t As New Mytextbox With {.MyCustomFormat = "文本"}, l As New Mylabel With {.MyCustomFormat = "文本"}
+        t.Value = "abc" : l.Value = "abc"
+        t.Size = New Drawing.Size(120, 30) : l.Size = New Drawing.Size(120, 30)
+        Assert.Equal("abc", t.Text)
+        Assert.Equal("abc", l.Text)
     End Sub
 
     <Theory>

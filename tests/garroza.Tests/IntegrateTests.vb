@@ -201,24 +201,27 @@ Public Class IntegrateTests
 
     <Fact>
     Public Sub TotalsAndCountsWithAndWithoutAGroup()
-        Dim sums As String = Nothing
+        Dim sums As String = Nothing, again As String = Nothing
+        Dim plain = CType(Sub(f)
+                              Dim d = CType(f, frmGroupSum)
+                              d.C1FlexGrid1(1, 2) = "计数" : d.C1FlexGrid1(4, 2) = "求和" : d.C1FlexGrid1(7, 2) = "求和"
+                              d.btnok.PerformClick()
+                          End Sub, Action(Of Form))
         Dim g = Open(True, Sub(f)
                                f.汇总计算ToolStripMenuItem.PerformClick()
                                sums = Rows(f.C1FlexGrid1, 3) & ";" & Rows(f.C1FlexGrid1, 0) & ";" & Rows(f.C1FlexGrid1, 6)
+                               f.汇总计算ToolStripMenuItem.PerformClick()
+                               again = Rows(f.C1FlexGrid1, 3)
                                f.btncancel.PerformClick()
                                f.汇总计算ToolStripMenuItem.PerformClick()
-                           End Sub,
-                     CType(Sub(f)
-                               Dim d = CType(f, frmGroupSum)
-                               d.C1FlexGrid1(1, 2) = "计数" : d.C1FlexGrid1(4, 2) = "求和" : d.C1FlexGrid1(7, 2) = "求和"
-                               d.btnok.PerformClick()
-                           End Sub, Action(Of Form)),
+                           End Sub, plain, plain,
                      CType(Sub(f)
                                Dim d = CType(f, frmGroupSum)
                                d.C1FlexGrid1(4, 1) = True : d.C1FlexGrid1(1, 2) = "计数"
                                d.btnok.PerformClick()
                            End Sub, Action(Of Form)))
         Assert.Equal("10,6,10,26;甲,乙,丙,3;1234.5,6,10,1250.5", sums)
+        Assert.Equal("10,6,10,26", again)
         Assert.Equal("10,6", Rows(g.C1FlexGrid1, 3))
         Assert.Equal("2,1", Rows(g.C1FlexGrid1, 0))
     End Sub

@@ -224,8 +224,11 @@ Public Class MainWindowTests
                                          u.btnadd.PerformClick()
                                          u.btnadd.PerformClick()
                                          u.btnadd.PerformClick()
-                                         u.TreeView1.SelectedNode = u.TreeView1.Nodes(1)
-                                         u.btnmodify.PerformClick()
+                                         For i = 1 To 3
+                                             u.TreeView1.SelectedNode = u.TreeView1.Nodes(0)
+                                             u.TreeView1.SelectedNode = u.TreeView1.Nodes(1)
+                                             u.btnmodify.PerformClick()
+                                         Next
                                          u.TreeView1.SelectedNode = u.TreeView1.Nodes(2)
                                          u.btnlimit.PerformClick()
                                          u.TreeView1.SelectedNode = u.TreeView1.Nodes(1)
@@ -234,16 +237,19 @@ Public Class MainWindowTests
                                          u.Close()
                                      End Sub),
                   add("li", "a1", "a2"), add("li", "a1", "a1"), add("li", "", ""), add("", "", ""), add("zhao", "", ""),
+                  add("li", "", ""),
                   Dialog(Of frmadduser)(Sub(a)
                                             a.Txtname.Text = "wang"
                                             a.btnok.PerformClick()
                                         End Sub),
+                  add("zhao", "", ""),
                   Dialog(Of frmlimit)(Sub(l)
                                           l.CheckBox3.Checked = True
                                           l.btnok.PerformClick()
                                       End Sub))
         main.用户管理ToolStripMenuItem.PerformClick()
-        Assert.Equal({"新密码与确认密码不符！", "新增用户成功！", "用户'li'已经存在！", "用户名不能为空！", "新增用户成功！", "修改用户成功！", "权限设置成功！", "确定删除'wang'吗？"}, Ui.Messages.ToArray())
+        Assert.Equal({"新密码与确认密码不符！", "新增用户成功！", "用户'li'已经存在！", "用户名不能为空！", "新增用户成功！",
+                      "修改用户成功！", "修改用户成功！", "用户'zhao'已经存在！", "权限设置成功！", "确定删除'wang'吗？"}, Ui.Messages.ToArray())
         Assert.Equal({"系统管理员", "zhao"}, nodes)
         Assert.Equal("系统管理员:1,zhao:1", Session.Execute("SELECT group_concat(用户名称 || ':' || 票据设计) FROM 系统登录表"))
     End Sub
