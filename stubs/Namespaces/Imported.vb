@@ -10,7 +10,7 @@ Namespace Interop.DAO
     End Class
 End Namespace
 
-' Imported by frmnote.12.vb, nothing used.
+' Imported by frmnote.importexport.vb, nothing used.
 Namespace AlreRel
     Public Class Placeholder
     End Class
@@ -26,7 +26,7 @@ Namespace AlreRel.DotNetCommunication
     End Class
 End Namespace
 
-' Imported by frmnote.12.vb, nothing used (the barcode control is Mabry.Windows.Forms.Barcode).
+' Imported by frmnote.importexport.vb, nothing used (the barcode control is Mabry.Windows.Forms.Barcode).
 Namespace Mabry.Barcode
     Public Class Placeholder
     End Class
