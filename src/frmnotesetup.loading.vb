@@ -104,12 +104,11 @@ Partial Public Class frmnotesetup
         Try
 
             If haschange = True Then
-                ' MsgBox returns 6 for Yes, which saves before closing, and 2 for Cancel, which
-                ' keeps the form open. No closes without saving.
+                ' Yes saves before closing and Cancel keeps the form open. No closes without saving.
                 Select Case MsgBox("是否保存对模板的更改?", MsgBoxStyle.OkCancel Or MsgBoxStyle.Critical Or MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Question)
-                    Case 6
+                    Case MsgBoxResult.Yes
                         Call save()
-                    Case 2
+                    Case MsgBoxResult.Cancel
                         e.Cancel = True
                 End Select
             End If
