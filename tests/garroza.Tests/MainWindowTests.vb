@@ -3,7 +3,7 @@ Imports System.IO
 Imports System.Linq
 Imports garroza.My
 
-' The main window's jobs (issue 9), each through the program's own menu items, buttons and events.
+' The main window's jobs, each through the program's own menu items, buttons and events.
 Public Class MainWindowTests
     ' Templates of one kind, named kind+01.., with a background picture 100 wide and 10*i high.
     Friend Shared Sub Seed(kind As String, count As Integer)
