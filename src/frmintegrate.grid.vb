@@ -298,7 +298,7 @@ Partial Public Class frmintegrate
                     .FocusRect = C1.Win.C1FlexGrid.FocusRectEnum.Solid
                     .AllowEditing = True
                 End If
-                .HighLight = C1.Win.C1FlexGrid.HighLightEnum.WhenFocused
+                .HighLight = C1.Win.C1FlexGrid.HighLightEnum.WithFocus
             End With
             With C1FlexGrid1.Styles
                 .Normal.Border.Color = System.Drawing.SystemColors.Control

@@ -53,7 +53,6 @@ Namespace C1.Win.C1FlexGrid
         Never = 0
         Always
         WithFocus
-        WhenFocused = WithFocus
     End Enum
     Public Enum SelectionModeEnum
         [Default] = 0
