@@ -85,36 +85,36 @@ Public Class Mytextbox
         End Get
         Set(ByVal Value As String)   '设置对齐方式
             Tlign = Value
-            ' The name gives the vertical part first, then the horizontal. VerticalAlign 0, 1
-            ' and 2 follow 靠上, 居中 and 靠下. A name not listed leaves the alignment unchanged.
+            ' The name gives the vertical part first, then the horizontal: 靠上, 居中 and 靠下 are
+            ' Top, Center and Bottom. A name not listed leaves the alignment unchanged.
             Select Case Tlign
                 Case "靠上靠左"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
-                    Me.VerticalAlign = 0
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Top
                 Case "居中靠左"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
-                    Me.VerticalAlign = 1
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Center
                 Case "靠下靠左"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Left
-                    Me.VerticalAlign = 2
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Bottom
                 Case "靠上居中"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-                    Me.VerticalAlign = 0
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Top
                 Case "居中居中"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-                    Me.VerticalAlign = 1
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Center
                 Case "靠下居中"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Center
-                    Me.VerticalAlign = 2
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Bottom
                 Case "靠上靠右"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-                    Me.VerticalAlign = 0
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Top
                 Case "居中靠右"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-                    Me.VerticalAlign = 1
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Center
                 Case "靠下靠右"
                     Me.TextAlign = System.Windows.Forms.HorizontalAlignment.Right
-                    Me.VerticalAlign = 2
+                    Me.VerticalAlign = C1.Win.C1Input.VerticalAlignEnum.Bottom
             End Select
         End Set
     End Property

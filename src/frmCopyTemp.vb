@@ -92,7 +92,7 @@ Public Class frmCopyTemp
             Tpjmb = New C1.Data.Express.C1ExpressTable()
             Tpjmb.ConnectionString = MyCon.ConnectionString
             Tpjmb.DbTableName = "票据模板表"
-            Tpjmb.Fields("票据模板ID").AutoIncrement = CType(3, C1.Data.SchemaObjects.AutoIncrementEnum)
+            Tpjmb.Fields("票据模板ID").AutoIncrement = C1.Data.SchemaObjects.AutoIncrementEnum.Always
             Tpjmb.ExpressConnection.Fill()
 
             pb.ProgressBar1.Value = 15
@@ -145,7 +145,7 @@ Public Class frmCopyTemp
             Tmbmx.ConnectionString = MyCon.ConnectionString
             Tmbmx.FillFilter = "票据模板名称='" & Replace(CmbCopyTemp.Text, "'", "''") & "'"
             Tmbmx.DbTableName = "模板明细表"
-            Tmbmx.Fields("模板明细ID").AutoIncrement = CType(3, C1.Data.SchemaObjects.AutoIncrementEnum)
+            Tmbmx.Fields("模板明细ID").AutoIncrement = C1.Data.SchemaObjects.AutoIncrementEnum.Always
             Tmbmx.ExpressConnection.Fill()
 
             pb.ProgressBar1.Value = 65

@@ -30,7 +30,7 @@ Partial Public Class frmnote
                 MyPrintDocument.DefaultPageSettings.Landscape = True
             End If
 
-            myPreviewPrintDoc.c1pBtnFilePrint1.Action = CType(0, C1.Win.C1PrintPreview.ToolBarButtonActionEnum)
+            myPreviewPrintDoc.c1pBtnFilePrint1.Action = C1.Win.C1PrintPreview.ToolBarButtonActionEnum.None
             myPreviewPrintDoc.C1PrintPreview1.Document = MyPrintDocument
             If myPreviewPrintDoc.ShowDialog() = System.Windows.Forms.DialogResult.OK Then '允许根据选择打印
                 pagenumber = 1
