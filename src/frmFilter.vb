@@ -330,7 +330,7 @@ Public Class frmFilter
         Try
             ' These characters are the separators in the stored preset format, so the key is
             ' blocked.
-            If CType(e.KeyChar, String) = "|" Or CType(e.KeyChar, String) = "," Or CType(e.KeyChar, String) = ";" Then
+            If e.KeyChar = "|" Or e.KeyChar = "," Or e.KeyChar = ";" Then
                 e.Handled = True
                 MsgBox("数据中不能包括以下字符,请修改！" + vbLf + "| , ;", MsgBoxStyle.Information)
             End If
