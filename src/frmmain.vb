@@ -309,9 +309,9 @@ Public Class frmmain
             End If
             Dim sn As String
             i = 0
-            ' These labels must stay in the same order as at 977. Row 4 is the empty spacer and
-            ' row 5 is the design entry, matching the RowSel checks. Rows 0–3 are used verbatim as
-            ' 票据种类 filter values, so they must match the stored kinds.
+            ' These labels must stay in the same order as in Myselitem_MouseHoverCell. Row 4 is the
+            ' empty spacer and row 5 is the design entry, matching the RowSel checks. Rows 0–3 are used
+            ' verbatim as 票据种类 filter values, so they must match the stored kinds.
             For Each sn In "支票;银行票据;邮政票据;常用票据;;票据设计".Split(";"c)
                 Me.Myselitem.Item(i, 0) = sn
                 Me.Myselitem.Rows(i).Height = 50
