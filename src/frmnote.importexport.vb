@@ -4,7 +4,7 @@ Imports System.io
 Imports System.Math
 Imports AlreRel.DotNetCommunication
 Imports System.Net.Sockets
-Imports Mabry.Barcode
+Imports Mabry.Windows.Forms.Barcode
 Imports AlreRel
 Imports AlreRel.DotNetDBAccess
 Partial Public Class frmnote

@@ -5,8 +5,8 @@ Imports Microsoft.Win32
 Imports System
 Imports System.Security.Principal
 Imports System.Runtime.InteropServices
-Imports Interop.JRO
-Imports Interop.DAO
+Imports JRO
+Imports DAO
 Partial Public Class frmnotesetup
     Inherits System.Windows.Forms.Form
 #Region "变量和模块引用"

@@ -1,11 +1,6 @@
 ' Stand-in: namespaces that the program only imports (no member of them is used).
-' Each needs one public type, or the import fails (Interop.*) or warns.
-Namespace Interop.JRO
-    Public Class Placeholder
-    End Class
-End Namespace
-
-Namespace Interop.DAO
+' Each needs one public type, or the import warns.
+Namespace DAO
     Public Class Placeholder
     End Class
 End Namespace
@@ -22,12 +17,6 @@ Namespace AlreRel.DotNetDBAccess
 End Namespace
 
 Namespace AlreRel.DotNetCommunication
-    Public Class Placeholder
-    End Class
-End Namespace
-
-' Imported by frmnote.importexport.vb, nothing used (the barcode control is Mabry.Windows.Forms.Barcode).
-Namespace Mabry.Barcode
     Public Class Placeholder
     End Class
 End Namespace
