@@ -7,7 +7,7 @@ Public Class frmloadexcel
     Public Tablecols As String
     Public colsvalue() As String
     Dim Mysheet As C1.C1Excel.XLSheet
-    Dim Mycombo As New List(Of ComboBox)
+    Dim combos As New List(Of ComboBox)
 
     Private Sub frmloadexcel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Try
@@ -33,7 +33,7 @@ Public Class frmloadexcel
                 cmb.SelectedIndex = heads.IndexOf(cols(k)) + 1
                 Panel1.Controls.Add(lbl)
                 Panel1.Controls.Add(cmb)
-                Mycombo.Add(cmb)
+                combos.Add(cmb)
             Next
         Catch ex As Exception
             MsgBox(ex.Message)
@@ -46,9 +46,9 @@ Public Class frmloadexcel
                 MsgBox("工作表中没有可导入的数据！", MsgBoxStyle.Exclamation)
                 Exit Sub
             End If
-            ReDim colsvalue(Mycombo.Count)
-            For k As Integer = 1 To Mycombo.Count
-                Dim c As Integer = Mycombo(k - 1).SelectedIndex - 1
+            ReDim colsvalue(combos.Count)
+            For k As Integer = 1 To combos.Count
+                Dim c As Integer = combos(k - 1).SelectedIndex - 1
                 Dim values(Mysheet.Rows.Count - 2) As String
                 For r As Integer = 1 To Mysheet.Rows.Count - 1
                     If c >= 0 Then values(r - 1) = Convert.ToString(Mysheet(r, c).Value) Else values(r - 1) = ""
