@@ -8,7 +8,7 @@ Partial Public Class frmnotesetup
     Dim bandstart As System.Drawing.Point
 
     ' Mono draws no text in a 6×6 label: the handles colorframe adds are filled with their colour instead.
-    Private Sub frmnotesetup_Handles(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmnotesetup_ShowHandles(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         AddHandler MDIchild.ControlAdded, AddressOf showhandle
     End Sub
 
