@@ -385,7 +385,6 @@ Public Class Mytextbox
                             Me.Font = mylabel.Font
                             shrinking = False
                             lastFont = Nothing
-                            Me.Controls.Remove(mylabel)       '将移去空间
                             Exit While
                         End If
                         i += -0.1F

@@ -14,8 +14,8 @@ Public Class frmNet
             str = sr.ReadLine
             sr.Close()
             If str.Substring(0, 1) = "c" Then
-                ' This fires Myclient_CheckedChanged, which disables OK while the box is empty; setting the text
-                ' afterwards lets TextChanged enable it again.
+                ' This fires Myclient_CheckedChanged, which disables OK while the box is empty;
+                ' setting the text afterwards lets TextChanged enable it again.
                 Myclient.Checked = True
                 LblserverIP.Visible = True
                 TxtserverIP.Visible = True

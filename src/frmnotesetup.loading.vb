@@ -181,9 +181,7 @@ Partial Public Class frmnotesetup
             MDIchild.Show()
             frmprogress.Close()
         Catch ex As Exception
-            If frmprogress IsNot Nothing Then
-                frmprogress.Close()
-            End If
+            If frmprogress IsNot Nothing Then frmprogress.Close()
             MsgBox(ex.Message)
         End Try
 

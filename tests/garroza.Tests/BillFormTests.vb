@@ -58,7 +58,7 @@ Public Class BillFormTests
     End Function
 
     ' Raises a control's own event as Windows does (OnMouseDown, OnGotFocus ...).
-    Private Shared Sub Fire(c As Control, name As String, Optional e As EventArgs = Nothing)
+    Friend Shared Sub Fire(c As Control, name As String, Optional e As EventArgs = Nothing)
         GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
     End Sub
     Private Shared Sub Click(c As Control)

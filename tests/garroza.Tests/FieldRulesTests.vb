@@ -1,9 +1,5 @@
 ' The field controls' own rules: amounts in Chinese and English capitals, dates in their styles, digits per cell.
 Public Class FieldRulesTests
-    Private Shared Sub Fire(c As Control, name As String, Optional e As EventArgs = Nothing)
-        GetType(Control).GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, {If(e, EventArgs.Empty)})
-    End Sub
-
     <Theory>
     <InlineData("0.05", "零伍分")>
     <InlineData("5.05", "伍元零伍分")>
@@ -60,7 +56,7 @@ Public Class FieldRulesTests
         Ui.Reset() : Ui.Answer()
         Dim s As New Myspace With {.Spacestyle = "金额间隔", .highdigit = 5, .lowdigit = 12}
         s.Value = "123.45"
-        Fire(s, "OnGotFocus") : s.Col = 0 : Fire(s, "OnKeyPress", New KeyPressEventArgs("9"c)) : Fire(s, "OnLostFocus")
+        BillFormTests.Fire(s, "OnGotFocus") : s.Col = 0 : BillFormTests.Fire(s, "OnKeyPress", New KeyPressEventArgs("9"c)) : BillFormTests.Fire(s, "OnLostFocus")
         Assert.Equal("90123.45", s.Value)
         Assert.Empty(Ui.Messages)
     End Sub
