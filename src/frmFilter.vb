@@ -230,7 +230,9 @@ Public Class frmFilter
                                 ' Columns 0 to 2 are pasted into the condition unquoted, so they
                                 ' must exactly match an item in their list.
                                 If Not IsListedValue(i1, CType(C1FlexGrid1.Item(i, i1), String)) Then MsgBox("请从列表中选择条件！", MsgBoxStyle.Exclamation) : Exit Sub
-                                sqlresult = sqlresult + C1FlexGrid1.Item(i, i1)
+                                ' The joiner and comparison words become SQL keywords here, cell by
+                                ' cell, so that a field name or a quoted value keeps its own text.
+                                sqlresult = sqlresult + If(i1 = 1, C1FlexGrid1.Item(i, i1), CStr(C1FlexGrid1.Item(i, i1)).Replace("包含", " like ").Replace("且", " and ").Replace("或", " or "))
                             End If
                         Else
                             ' An empty cell ends the current row, so any cells after it are
@@ -240,9 +242,6 @@ Public Class frmFilter
                     End If
                 Next
             Next
-            ' Turns the Chinese joiner and comparison words into SQL keywords only after the whole
-            ' string is built.
-            sqlresult = sqlresult.Replace("包含", " like ").Replace("且", " and ").Replace("或", " or ")
             Me.DialogResult = Windows.Forms.DialogResult.OK
         Catch ex As Exception
             MsgBox(ex.Message, MsgBoxStyle.OkOnly)
@@ -280,6 +279,11 @@ Public Class frmFilter
         Try
             If MsgBox("确定删除方案'" + Planname.Text + "'吗？", MsgBoxStyle.OkCancel + MsgBoxStyle.Question) = MsgBoxResult.Ok And Planname.FindStringExact(Planname.Text) <> -1 Then
                 MyPlan((Planname.FindStringExact(Planname.Text))) = ""
+                ' Later presets move down one slot to stay aligned with Planname after RemoveAt.
+                For k As Integer = Planname.FindStringExact(Planname.Text) To MyPlan.Length - 2
+                    MyPlan(k) = MyPlan(k + 1)
+                Next
+                MyPlan(MyPlan.Length - 1) = ""
                 Planname.Items.RemoveAt(Planname.FindStringExact(Planname.Text))
                 If Planname.Items.Count > 0 Then Planname.SelectedIndex = 0
                 Filldate()

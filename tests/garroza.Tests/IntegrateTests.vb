@@ -144,15 +144,20 @@ Public Class IntegrateTests
 
     <Fact>
     Public Sub AFilterNarrowsTheRows()
+        Dim condition = ""
         Dim g = Open(True, Sub(f) f.btnsql.PerformClick(),
                      CType(Sub(f)
                                Dim d = CType(f, frmFilter)
                                d.C1FlexGrid1(1, 1) = "金额" : d.C1FlexGrid1(1, 2) = ">" : d.C1FlexGrid1(1, 3) = "7"
                                d.C1FlexGrid1.Rows.Count = 3
                                d.C1FlexGrid1(2, 0) = "且" : d.C1FlexGrid1(2, 1) = "开票日期" : d.C1FlexGrid1(2, 2) = "<" : d.C1FlexGrid1(2, 3) = "2024-03-01"
+                               d.C1FlexGrid1.Rows.Count = 4
+                               d.C1FlexGrid1(3, 0) = "且" : d.C1FlexGrid1(3, 1) = "收款人" : d.C1FlexGrid1(3, 2) = "<>" : d.C1FlexGrid1(3, 3) = "甲或乙"
                                d.btnok.PerformClick()
+                               condition = d.sqlresult
                            End Sub, Action(Of Form)))
         Assert.Equal("甲", String.Join(",", g.dv1.Cast(Of DataRowView).Select(Function(v) v(0))))
+        Assert.Equal("金额>7 and 开票日期<#2024-03-01 00:00:00# and 收款人<>'甲或乙'", condition) ' the value's 或 stays text
     End Sub
 
     ' A click on an item of the 关系 cell's list (Mono's list) sets the cell, in a second row as in the first.
@@ -176,13 +181,14 @@ Public Class IntegrateTests
         Assert.Empty(Ui.Messages)
     End Sub
 
-    ' 过滤 and 汇总计算 keep named plans in 方案表: saved in one opening, loaded and deleted in the next.
+    ' 过滤 and 汇总计算 keep named plans in 方案表: two saved in one opening, loaded, and the first deleted in the next.
     <Fact>
     Public Sub PlansAreSavedLoadedAndDeleted()
         Dim loaded As New List(Of Object), kept As New List(Of Object)
         Dim plan = Function(d As Form, grid As C1FlexGrid, r As Integer, c As Integer, v As String, owner As String, saving As Boolean)
                        Dim name = CType(d.Controls.Find("Planname", True)(0), ComboBox)
-                       If saving Then grid(r, c) = v : name.Text = "p1" Else name.SelectedIndex = 0 : loaded.Add(grid(r, c))
+                       If saving Then name.Text = "p0" : CType(d.Controls.Find("btnsave", True)(0), Button).PerformClick()
+                       If saving Then grid(r, c) = v : name.Text = "p1" Else name.SelectedIndex = 1 : loaded.Add(grid(r, c)) : name.SelectedIndex = 0
                        CType(d.Controls.Find(If(saving, "btnsave", "btndel"), True)(0), Button).PerformClick()
                        kept.Add(Session.Execute("SELECT 方案名称 || '=' || 方案值 FROM 方案表 WHERE 所属窗体=?", owner))
                        d.Close()
@@ -195,7 +201,9 @@ Public Class IntegrateTests
                        f.汇总计算ToolStripMenuItem.PerformClick() : f.汇总计算ToolStripMenuItem.PerformClick()
                    End Sub, filter(True), filter(False), DialogResult.OK, sums(True), sums(False), DialogResult.OK)
         Assert.Equal({"124", "求和"}, loaded)
-        Assert.Equal({"p1=,,,124", "=", "p1=收款人,False,;单价,False,;数量,False,;金额,False,求和;开票日期,False,;号码,False,;小写金额,False,", "="}, kept)
+        Dim noSums = "收款人,False,;单价,False,;数量,False,;金额,False,;开票日期,False,;号码,False,;小写金额,False,"
+        Dim sum = "收款人,False,;单价,False,;数量,False,;金额,False,求和;开票日期,False,;号码,False,;小写金额,False,"
+        Assert.Equal({"p0|p1=,,,|,,,124", "p1=,,,124", "p0|p1=" & noSums & "|" & sum, "p1=" & sum}, kept)
         Assert.DoesNotContain("Index was outside the bounds of the array.", Ui.Messages)
     End Sub
 
