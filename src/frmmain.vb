@@ -680,26 +680,25 @@ Public Class frmmain
                 ' entries reaches Entries(0) below and throws into the catch.
                 If acf.Entries.Count > 1 Then
                     MsgBox("此备份为完整备份,恢复后将创建一个文件夹,如果您想使用恢复后的文件,可将内含背景图片文件夹覆盖软件安装目录下的同名文件即可！", MsgBoxStyle.OkOnly)
-                    ' The restore folder is the backup path cut at its first dot. For example,
-                    ' "D:\bak\a.AIB" gives "D:\bak\a", but a dot anywhere earlier in the path cuts
-                    ' there instead.
-                    Directory.CreateDirectory(sf.FileName.Substring(0, sf.FileName.IndexOf(".")))
-                    Directory.CreateDirectory(sf.FileName.Substring(0, sf.FileName.IndexOf(".")) & "\背景图片")
+                    ' The restore folder is the backup path cut at its last dot. For example,
+                    ' "D:\bak.1\a.AIB" gives "D:\bak.1\a".
+                    Directory.CreateDirectory(sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")))
+                    Directory.CreateDirectory(sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")) & "\背景图片")
                     For i = 0 To acf.Entries.Count - 1
                         ' Any entry whose name contains "AIS" (case-sensitive) goes to the folder
                         ' root. Every other entry goes into the 背景图片 subfolder.
                         If Not acf.Entries(i).FileName.LastIndexOf("AIS") = -1 Then '检测是否为账套文件
-                            Dim destAis As String = sf.FileName.Substring(0, sf.FileName.IndexOf(".")) & "\" & acf.Entries(i).FileName
-                            CheckEntryPath(sf.FileName.Substring(0, sf.FileName.IndexOf(".")), destAis, acf.Entries(i).FileName)
+                            Dim destAis As String = sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")) & "\" & acf.Entries(i).FileName
+                            CheckEntryPath(sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")), destAis, acf.Entries(i).FileName)
                             acf.Entries.Extract(i, destAis)
                         Else
-                            Dim destImg As String = sf.FileName.Substring(0, sf.FileName.IndexOf(".")) & "\背景图片\" & acf.Entries(i).FileName
-                            CheckEntryPath(sf.FileName.Substring(0, sf.FileName.IndexOf(".")) & "\背景图片", destImg, acf.Entries(i).FileName)
+                            Dim destImg As String = sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")) & "\背景图片\" & acf.Entries(i).FileName
+                            CheckEntryPath(sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")) & "\背景图片", destImg, acf.Entries(i).FileName)
                             acf.Entries.Extract(i, destImg)
                         End If
 
                     Next
-                    MsgBox("账套恢复至新建文件夹‘" & sf.FileName.Substring(0, sf.FileName.IndexOf(".")) & "’成功！", MsgBoxStyle.Information)
+                    MsgBox("账套恢复至新建文件夹‘" & sf.FileName.Substring(0, sf.FileName.LastIndexOf(".")) & "’成功！", MsgBoxStyle.Information)
                 Else
                     ' The check covers the same path that the success message reports for a
                     ' single-entry backup.
@@ -1156,6 +1155,7 @@ Public Class frmmain
                                         mydr2("排序位置") = mydview5(j)("排序位置")
                                         mydr2("所属选项卡") = mydview5(j)("所属选项卡")
                                         mydr2("列名") = mydview5(j)("数值")
+                                        mydr2("数值") = ""
                                         mydview6.RowFilter = "属性='V'and 所属选项卡='" + mydview(k)("数值") + "'and 所属列='" + mydview5(j)("数值") + "'"
                                         Dim n As Short
                                         For n = 0 To CShort(mydview6.Count - 1)
@@ -1356,6 +1356,9 @@ Public Class frmmain
                 End If
             End If
         Catch ex As Exception
+            ' A ledger whose version could not be read leaves its table behind, so the next
+            ' upgrade can add it again.
+            If Me.DS1.Tables.Contains("账套信息表") Then Me.DS1.Tables.Remove("账套信息表")
             MsgBox(ex.Message)
         End Try
     End Sub

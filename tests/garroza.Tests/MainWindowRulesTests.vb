@@ -26,7 +26,7 @@ Public Class MainWindowRulesTests
     End Function
 
     ' A 6.6 ledger with the old tables the upgrade reads: one template with a date field, its numbers,
-    ' query and batch-print values, one user and one lookup tab.
+    ' query and batch-print values, one user and one lookup tab with a field of two values and one of none.
     Friend Shared Sub OldLedger(file As String, version As Double)
         Using con As New Mono.Data.Sqlite.SqliteConnection("Data Source=" & Path.GetFullPath(file))
             con.Open()
@@ -48,7 +48,7 @@ Public Class MainWindowRulesTests
                 "INSERT INTO 系统登录表 VALUES (1, '张三', 'old');" &
                 "INSERT INTO 套打查询表 VALUES (1, 5, '甲', '旧支票', '票据查询'), (2, 5, 'A', '旧支票', '批量套打'), (3, 5, 'B', '旧支票', '批量套打');" &
                 "INSERT INTO 号码登记表 VALUES (1, '旧支票', '001'), (2, '旧支票', '002');" &
-                "INSERT INTO 资料表 VALUES (1, 'T', '银行', '', '', 1, 0), (2, 'F', '户名', '银行', '', 1, 80), (3, 'V', '张', '银行', '户名', 0, 0), (4, 'V', '李', '银行', '户名', 0, 0);", con)
+                "INSERT INTO 资料表 VALUES (1, 'T', '银行', '', '', 1, 0), (2, 'F', '户名', '银行', '', 1, 80), (3, 'V', '张', '银行', '户名', 0, 0), (4, 'V', '李', '银行', '户名', 0, 0), (5, 'F', '账号', '银行', '', 2, 80);", con)
                 cmd.Parameters.Add(New Mono.Data.Sqlite.SqliteParameter With {.Value = version})
                 cmd.ExecuteNonQuery()
             End Using
@@ -85,12 +85,16 @@ Public Class MainWindowRulesTests
         Assert.False(File.Exists("bak/evil.AIS") OrElse File.Exists("bak/in/evil.jpg") OrElse File.Exists("bak/evil.jpg"))
     End Sub
 
+    ' A file with no version table fails, and does not stop the next upgrade from reading its version.
     <Fact>
     Public Sub UpgradeRefusesALedgerOfAnotherVersion()
         Dim main = Session.LogIn()
         OldLedger("old.AIS", 6.5)
-        Ui.Answer(Path.GetFullPath("old.AIS"))
+        File.WriteAllBytes("empty.AIS", {})
+        Ui.Answer(Path.GetFullPath("empty.AIS"), Path.GetFullPath("old.AIS"))
         main.升级旧账套ToolStripMenuItem1.PerformClick()
-        Assert.Equal({"系统只能升级6.6账套,其他账套升级请联系软件开发商！"}, Ui.Messages.ToArray())
+        main.升级旧账套ToolStripMenuItem1.PerformClick()
+        Assert.Equal("系统只能升级6.6账套,其他账套升级请联系软件开发商！", Ui.Messages.Last())
+        Assert.Equal(2, Ui.Messages.Count)
     End Sub
 End Class

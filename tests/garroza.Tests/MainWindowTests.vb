@@ -168,14 +168,15 @@ Public Class MainWindowTests
         Dim main = Session.LogIn()
         Directory.CreateDirectory("bak")
         MainWindowRulesTests.Zip("bak/one.AIB", "a.AIS")
-        MainWindowRulesTests.Zip("bak/full.AIB", "b.AIS", "p.jpg")
-        Ui.Answer(Path.GetFullPath("bak/one.AIB"), Path.GetFullPath("bak/full.AIB"))
+        Directory.CreateDirectory("bak/v1.0")
+        MainWindowRulesTests.Zip("bak/v1.0/full.AIB", "b.AIS", "p.jpg")
+        Ui.Answer(Path.GetFullPath("bak/one.AIB"), Path.GetFullPath("bak/v1.0/full.AIB"))
         main.账套恢复ToolStripMenuItem.PerformClick()
         main.账套恢复ToolStripMenuItem.PerformClick()
         Assert.Equal("a.AIS", File.ReadAllText("bak/a.AIS"))
-        Assert.Equal("b.AIS", File.ReadAllText("bak/full/b.AIS"))
-        Assert.Equal("p.jpg", File.ReadAllText("bak/full/背景图片/p.jpg"))
-        Assert.Equal("账套恢复至新建文件夹‘" & Path.GetFullPath("bak/full") & "’成功！", Ui.Messages.Last())
+        Assert.Equal("b.AIS", File.ReadAllText("bak/v1.0/full/b.AIS")) ' next to the backup, in a folder with a dot
+        Assert.Equal("p.jpg", File.ReadAllText("bak/v1.0/full/背景图片/p.jpg"))
+        Assert.Equal("账套恢复至新建文件夹‘" & Path.GetFullPath("bak/v1.0/full") & "’成功！", Ui.Messages.Last())
     End Sub
 
     <Fact>
@@ -204,7 +205,7 @@ Public Class MainWindowTests
         Assert.Equal("旧支票|背景图片/a.jpg|7|001;002", Session.Execute("SELECT 票据模板名称 || '|' || 背景图片 || '|' || 模板版本 || '|' || 票据号码 FROM 票据模板表"))
         Assert.Equal("张三|", Session.Execute("SELECT group_concat(用户名称 || '|' || 用户密码) FROM 系统登录表"))
         Assert.Equal("日期|2007年1月1日|20|甲|A|B", Session.Execute("SELECT M控件类型 || '|' || MT1 || '|' || MT4 || '|' || 查询表数据 || '|' || 套打表数据 FROM 模板明细表"))
-        Assert.Equal("T::银行,F:户名:张|李", Session.Execute("SELECT group_concat(属性 || ':' || 列名 || ':' || 数值) FROM 资料表"))
+        Assert.Equal("T::银行,F:户名:张|李,F:账号:", Session.Execute("SELECT group_concat(属性 || ':' || 列名 || ':' || 数值) FROM 资料表"))
         Reload(main, "张三")
         Assert.Equal(36, main.Myflex.GetCellImage(0, 0).Height)
     End Sub
