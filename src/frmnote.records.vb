@@ -71,7 +71,10 @@ Partial Public Class frmnote
             DS1.Tables.Item("票据模板表").EndInit()
             MyCommand1.Update(DS1.Tables.Item("票据模板表"))
         Catch ex As Exception
-            MsgBox(ex.Message)
+            ' The half-appended bill is taken back, and the caller's Catch shows the message, so
+            ' the save stops there instead of writing the rows and reporting success.
+            Tmbmx.RejectChanges()
+            Throw
         End Try
     End Sub
     ''' <summary>

@@ -14,8 +14,10 @@ Public Class frmnotereg
                 Select Case MsgBox("是否保存对号码登记的更改?", MsgBoxStyle.YesNoCancel + MsgBoxStyle.Exclamation, )
                     Case MsgBoxResult.Yes
                         ' Yes saves through the OK handler, No closes without saving, and Cancel
-                        ' keeps the form open.
+                        ' keeps the form open. btnOK_Click reports its own errors; if the save
+                        ' fails, haschange stays set and closing is cancelled.
                         btnOK_Click(sender, e)
+                        If haschange Then e.Cancel = True
                     Case MsgBoxResult.Cancel
                         e.Cancel = True
                 End Select

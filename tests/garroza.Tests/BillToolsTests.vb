@@ -21,18 +21,24 @@ Partial Public Class BillFormTests
 
     <Fact>
     Public Sub RegisteredNumbersAreOfferedAndTheLastIsUsedUp()
-        Dim listed = ""
+        Dim listed = "", stayed = False
         OpenBill(Sub(f)
                      f.btnNotereg.PerformClick()
                      Dim no = CType(Field(f, "号码"), Mycombo)
                      listed = no.Addrowdata
                      no.C1Combo1.Text = "A0100"
                      f.btnsave.PerformClick()
+                     ' From here the ledger refuses to write the template's numbers.
+                     Session.Execute("CREATE TRIGGER refused BEFORE UPDATE ON 票据模板表 BEGIN SELECT RAISE(ABORT, 'refused'); END")
+                     no.C1Combo1.Text = "A0099"
+                     f.btnsave.PerformClick()
                      Ui.Answer(Ui.Act(Sub(r)
                                        Dim g = CType(r, frmnotereg)
                                        g.Txtbegin.Text = "7" : g.btnAdd.PerformClick()
                                        g.Close()
-                                   End Sub), DialogResult.No)
+                                       stayed = g.Visible
+                                       If stayed Then g.Close()
+                                   End Sub), DialogResult.Yes, DialogResult.OK, DialogResult.No)
                      f.btnNotereg.PerformClick()
                  End Sub, Nothing, {
                  CType(Sub(r As Form)
@@ -44,7 +50,9 @@ Partial Public Class BillFormTests
         Assert.Equal("NO001;NO002;NO003;A0098;A0099;A0100", listed)
         Assert.Equal("NO001;NO002;NO003;A0098;A0099", Ledger("SELECT 票据号码 FROM 票据模板表"))
         Assert.Equal("A0100", Ledger("SELECT 查询表数据 FROM 模板明细表 WHERE 控件名称='号码'"))
-        Assert.Equal(1, Ui.Messages.Where(Function(m) m = "是否保存对号码登记的更改?").Count()) ' on closing the window, not on 确定
+        Assert.Equal(2, Ui.Messages.Where(Function(m) m = "是否保存对号码登记的更改?").Count()) ' on closing the window, not on 确定
+        Assert.Equal(1, Ui.Messages.Where(Function(m) m = "保存成功！").Count()) ' the refused bill is not saved
+        Assert.True(stayed) ' a refused save on closing keeps the window open
     End Sub
 
     <Fact>
