@@ -137,7 +137,8 @@ Public Class frmrelationnote
 
                 If Myrel.Rows.Item(ListBox1.SelectedIndex).Item(1) <> "" Then
                     Dim i As Short = 0
-                    ' Row i exists before its cells are written; a blank row is left below the last pair.
+                    ' Row i exists before its cells are written, and a blank row is left below the
+                    ' last pair.
                     C1FlexGrid1.Rows.Count = 1
                     For Each bb As String In Myrel.Rows.Item(ListBox1.SelectedIndex).Item(1).Split(";"c)
                         ' Each segment is split at its first "=". A related field name may contain

@@ -187,8 +187,12 @@ Public Class IntegrateTests
         Dim loaded As New List(Of Object), kept As New List(Of Object)
         Dim plan = Function(d As Form, grid As C1FlexGrid, r As Integer, c As Integer, v As String, owner As String, saving As Boolean)
                        Dim name = CType(d.Controls.Find("Planname", True)(0), ComboBox)
-                       If saving Then name.Text = "p0" : CType(d.Controls.Find("btnsave", True)(0), Button).PerformClick()
-                       If saving Then grid(r, c) = v : name.Text = "p1" Else name.SelectedIndex = 1 : loaded.Add(grid(r, c)) : name.SelectedIndex = 0
+                       If saving Then
+                           name.Text = "p0" : CType(d.Controls.Find("btnsave", True)(0), Button).PerformClick()
+                           grid(r, c) = v : name.Text = "p1"
+                       Else
+                           name.SelectedIndex = 1 : loaded.Add(grid(r, c)) : name.SelectedIndex = 0
+                       End If
                        CType(d.Controls.Find(If(saving, "btnsave", "btndel"), True)(0), Button).PerformClick()
                        kept.Add(Session.Execute("SELECT 方案名称 || '=' || 方案值 FROM 方案表 WHERE 所属窗体=?", owner))
                        d.Close()
